@@ -71,7 +71,7 @@ Public Class frmConsultaPedido
                             ' Each combo sub-item gets a new produto loaded by its codigo for this
                             ' establishment. This replaces any produto already held by the order
                             ' object.
-                            itemCombo.produto = New produto
+                            itemCombo.produto = New modelBrilatra.produto
                             itemCombo.produto.selecionarProdID(estabBrilatra.id_estabelecimento, itemCombo.codigo, False, 0)
 
                             ' Sub-item rows leave the unit and total price columns blank.
