@@ -1,5 +1,7 @@
 ''' <summary>
-''' Declares no members, so it adds only the type name.
+''' A call-center store, as BLL.CallCenterBLL.selecionarLojasCallCenter lists it: its codloja and the name lblLoja shows.
 ''' </summary>
 Public Class CallCenter
+    Public Property codloja As Integer
+    Public Property nomeFantasia As String = ""
 End Class

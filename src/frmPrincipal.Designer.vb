@@ -44,6 +44,7 @@ Partial Class frmPrincipal
         Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.MotivosToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.Panel1 = New System.Windows.Forms.Panel()
         Me.lblLoja = New System.Windows.Forms.Label()
         Me.Panel2 = New System.Windows.Forms.Panel()
@@ -266,7 +267,7 @@ Partial Class frmPrincipal
         '
         'ContextMenuStrip1
         '
-        Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem1, Me.ToolStripMenuItem2})
+        Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem1, Me.MotivosToolStripMenuItem, Me.ToolStripMenuItem2})
         Me.ContextMenuStrip1.Name = "ContextMenuStrip1"
         Me.ContextMenuStrip1.Size = New System.Drawing.Size(177, 48)
         '
@@ -275,6 +276,12 @@ Partial Class frmPrincipal
         Me.ToolStripMenuItem1.Name = "ToolStripMenuItem1"
         Me.ToolStripMenuItem1.Size = New System.Drawing.Size(176, 22)
         Me.ToolStripMenuItem1.Text = "Abrir Gerenciador"
+        '
+        'MotivosToolStripMenuItem
+        '
+        Me.MotivosToolStripMenuItem.Name = "MotivosToolStripMenuItem"
+        Me.MotivosToolStripMenuItem.Size = New System.Drawing.Size(176, 22)
+        Me.MotivosToolStripMenuItem.Text = "Motivos"
         '
         'ToolStripMenuItem2
         '
@@ -549,6 +556,7 @@ Partial Class frmPrincipal
     Friend WithEvents ContextMenuStrip1 As ContextMenuStrip
     Friend WithEvents ToolStripMenuItem1 As ToolStripMenuItem
     Friend WithEvents ToolStripMenuItem2 As ToolStripMenuItem
+    Friend WithEvents MotivosToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents visualizar As DataGridViewImageColumn
     Friend WithEvents PictureBox1 As PictureBox
     Friend WithEvents Panel1 As Panel

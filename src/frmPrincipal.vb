@@ -121,6 +121,7 @@ Public Class frmPrincipal
                     Next
 
                 End If
+                If estabBrilatra.enviaremailnotificacaocliente = "S" Then listPedido.ForEach(AddressOf enviarEmailNotificaoCliente)
 
             End If
         Catch ex As Exception
@@ -941,7 +942,7 @@ Public Class frmPrincipal
 
     End Sub
 
-    Private Sub MotivosToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub MotivosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MotivosToolStripMenuItem.Click
         Dim frm As New frmMotivo
         frm.ShowDialog(Me)
     End Sub
