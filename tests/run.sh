@@ -11,7 +11,8 @@ out=tests/bin/Debug
 bash stubs/servers.sh start
 trap 'bash stubs/servers.sh stop' EXIT
 set +e
-MONO_IOMAP=all xvfb-run -a mono "$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" \
+packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
+MONO_IOMAP=all xvfb-run -a mono "$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" \
   "$out/GerenciadorBrilatra.Tests.dll" -noshadow -parallel none | tee /tmp/xunit-out.txt
 rc=${PIPESTATUS[0]}
 set -e
