@@ -6,6 +6,8 @@ root=$(cd "$(dirname "$0")" && pwd)
 cd "$root"
 dotnet build GerenciadorBrilatra.slnx -nologo -v q
 exe=src/bin/Debug
+# MONO_IOMAP maps the backslashes but not the case, and the start also looks for modelbrilatra.dll.
+ln -sf modelBrilatra.dll "$exe/modelbrilatra.dll"
 # Mono leaves System.Management unimplemented: the stand-in lies beside the exe for Mono runs.
 cp stubs/System.Management/bin/Debug/System.Management.dll "$exe/"
 bash stubs/servers.sh start

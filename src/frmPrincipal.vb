@@ -676,7 +676,8 @@ Public Class frmPrincipal
                     End Try
 
                     If aplicacao.ToUpper = "JALSALIA" Then
-                        modelBrilatra.conexao.cnmySQL = "server=dbserver.example; user id=USUARIO; password=SENHA; database=BANCO"
+                        ' App.config's cnmySQLJalsaLia points the platform at this machine; without it the fixed server stays.
+                        modelBrilatra.conexao.cnmySQL = If(Configuration.ConfigurationManager.AppSettings("cnmySQLJalsaLia"), "server=dbserver.example; user id=USUARIO; password=SENHA; database=BANCO")
 
                         Me.Name = "Gerenciador JalsaLia"
 

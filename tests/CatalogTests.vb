@@ -8,18 +8,14 @@ Public Class CatalogTests
     Implements IDisposable
 
     Private Shared ReadOnly rnd As New Random()
-    Private Const flags = System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.Static Or
-        System.Reflection.BindingFlags.Public Or System.Reflection.BindingFlags.NonPublic
     Private ReadOnly loja As Integer = 900000 + rnd.Next(1, 99999)
     Private ReadOnly base As Integer = 800000 + rnd.Next(1, 99999) * 10
     Private ReadOnly forms As New List(Of Form)
     Private ReadOnly limpeza As New List(Of String)
 
     Public Sub New()
-        Dim exe = GetType(GerenciadorBrilatra.frmImportSincTaltatix).Assembly
-        Dim udl = Path.Combine(Path.GetDirectoryName(exe.Location), "TALTATIX.UDL")
-        If Not File.Exists(udl) Then File.WriteAllText(udl, "[oledb]" & vbCrLf & "Provider=SQLOLEDB.1;Initial Catalog=taltatix;Data Source=127.0.0.1" & vbCrLf)
-        exe.GetType("GerenciadorBrilatra.moduloGerenciador").GetProperty("estabBrilatra", flags).GetValue(Nothing).id_estabelecimento = loja
+        EscreverUdl()
+        Modulo.GetProperty("estabBrilatra").GetValue(Nothing).id_estabelecimento = loja
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -28,33 +24,20 @@ Public Class CatalogTests
             f.Dispose()
         Next
         For Each s In limpeza
-            sql("taltatix", s, base)
+            Sql("taltatix", s, base)
         Next
     End Sub
-
-    Private Shared Function sql(banco As String, texto As String, ParamArray valores() As Object) As DataTable
-        Using con As New MySqlConnector.MySqlConnection("server=127.0.0.1;port=3306;user id=brilatra;password=brilatra;database=" & banco)
-            con.Open()
-            Dim cmd As New MySqlConnector.MySqlCommand(texto, con)
-            For i = 0 To valores.Length - 1
-                cmd.Parameters.AddWithValue("@p" & i, valores(i))
-            Next
-            Dim dt As New DataTable
-            dt.Load(cmd.ExecuteReader())
-            Return dt
-        End Using
-    End Function
 
     ''' <summary>A point-of-sale department, sold ("SAIDA") and active, as the form lists them.</summary>
     Private Function seedDepto(codigo As Integer, nome As String) As String
         Dim cod = Right("   " & codigo, 3)
-        sql("taltatix", "delete from depto where codigo = @p0; insert into depto (codigo, nome, finalidade, situacao, completa1und, deptosVinculados) values (@p0, @p1, 'SAIDA', 'ATIVO', '', @p2)", cod, nome, "1,2")
+        Sql("taltatix", "delete from depto where codigo = @p0; insert into depto (codigo, nome, finalidade, situacao, completa1und, deptosVinculados) values (@p0, @p1, 'SAIDA', 'ATIVO', '', @p2)", cod, nome, "1,2")
         limpeza.Add("delete from depto where codigo = '" & cod & "'")
         Return cod
     End Function
 
     Private Sub seedProduto(codigo As Integer, nome As String, depart As String, finalidade As String, Optional nomei As String = "", Optional fracao As String = "N")
-        sql("taltatix", "insert into produto (codigo, nome, nomei, tipo, depart, pvenda, promocao, epreco, ppromoentrega, precoBalcao, precoPromocaoBalcao, precoweb, precowebpromocao, finalidade, maior, descric, vendaporfracao, PRODUTOWEBDIASEMANA, promocaowebdiasemana) " &
+        Sql("taltatix", "insert into produto (codigo, nome, nomei, tipo, depart, pvenda, promocao, epreco, ppromoentrega, precoBalcao, precoPromocaoBalcao, precoweb, precowebpromocao, finalidade, maior, descric, vendaporfracao, PRODUTOWEBDIASEMANA, promocaowebdiasemana) " &
             "values (@p0, @p1, @p2, 'UN', @p3, 12.5, 11, 13.5, 12, 10, 9, 14, 13, @p4, 'N', 'desc', @p5, '1234567', '17')", codigo, nome, nomei, depart, finalidade, fracao)
         limpeza.Add("delete from produto where codigo = " & codigo)
     End Sub
@@ -67,27 +50,19 @@ Public Class CatalogTests
         forms.Add(f)
         f.Show()
         Application.DoEvents()
-        If aba IsNot Nothing Then ctl(f, "TabControl1").SelectedTab = ctl(f, aba)
+        If aba IsNot Nothing Then Membro(f, "TabControl1").SelectedTab = Membro(f, aba)
         Application.DoEvents()
         Return f
     End Function
 
-    Private Shared Function ctl(f As Object, nome As String) As Object
-        Return f.GetType().GetProperty(nome, flags).GetValue(f)
-    End Function
-
-    Private Shared Sub chamar(f As Object, nome As String, ParamArray args() As Object)
-        f.GetType().GetMethod(nome, flags).Invoke(f, args)
-    End Sub
-
     Private Shared Function linha(f As Object, grid As String, codigo As Integer) As DataGridViewRow
-        Return CType(ctl(f, grid), DataGridView).Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) CInt(r.Cells(1).Value) = codigo)
+        Return CType(Membro(f, grid), DataGridView).Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) CInt(r.Cells(1).Value) = codigo)
     End Function
 
     ''' <summary>Clicks the check box of the row with that code, as a user would.</summary>
     Private Shared Sub clicar(f As Object, grid As String, ParamArray codigos() As Integer)
         For Each c In codigos
-            chamar(f, grid & "_CellContentClick", ctl(f, grid), New DataGridViewCellEventArgs(0, linha(f, grid, c).Index))
+            Chamar(f, grid & "_CellContentClick", Membro(f, grid), New DataGridViewCellEventArgs(0, linha(f, grid, c).Index))
         Next
     End Sub
 
@@ -99,13 +74,13 @@ Public Class CatalogTests
     Public Sub DepartamentosMarcadosSaoOsAtivosDaLoja()
         Dim d1 = seedDepto(base Mod 900 + 10, "BEBIDAS " & base)
         Dim d2 = seedDepto(base Mod 900 + 11, "DOCES " & base)
-        sql("brilatra", "insert into depto (id_estabelecimento, codigo, nome, situacao) values (@p0, @p1, 'ANTIGO', 'ATIVO')", loja, base Mod 900 + 12)
+        Sql("brilatra", "insert into depto (id_estabelecimento, codigo, nome, situacao) values (@p0, @p1, 'ANTIGO', 'ATIVO')", loja, base Mod 900 + 12)
 
         Dim f = abrir("tabDepto")
         clicar(f, "dgvDeptos", CInt(d1))
         Assert.True(f.importSincDeptos())
 
-        Dim dt = sql("brilatra", "select codigo, nome, situacao, completa1und, deptoweb, deptosvinculados from depto where id_estabelecimento = @p0 order by codigo", loja)
+        Dim dt = Linhas("brilatra", "select codigo, nome, situacao, completa1und, deptoweb, deptosvinculados from depto where id_estabelecimento = @p0 order by codigo", loja)
         Assert.Equal(2, dt.Rows.Count)
         Assert.Equal({CInt(d1), "BEBIDAS " & base, "ATIVO", "N", "S", "1,2"}, dt.Rows(0).ItemArray)
         Assert.Equal("INATIVO", dt.Rows(1)("situacao"))
@@ -123,11 +98,11 @@ Public Class CatalogTests
 
         Dim f = abrir()
         clicar(f, "dgvProduto", base + 1, base + 2)
-        chamar(f, "btnAdd_Click", Nothing, EventArgs.Empty)
+        Chamar(f, "btnAdd_Click", Nothing, EventArgs.Empty)
         Assert.Null(linha(f, "dgvProduto", base + 1))
         Assert.True(f.importSincProdutos())
 
-        Dim dt = sql("brilatra", "select codigo, nome, tipo, depart, pvenda, promocao, epreco, ppromoentrega, precobalcao, precopromocaobalcao, precoweb, precowebpromocao, finalidade, produtowebdiasemana, promocaowebdiasemana, combo, ativo from produto where id_estabelecimento = @p0 order by codigo", loja)
+        Dim dt = Linhas("brilatra", "select codigo, nome, tipo, depart, pvenda, promocao, epreco, ppromoentrega, precobalcao, precopromocaobalcao, precoweb, precowebpromocao, finalidade, produtowebdiasemana, promocaowebdiasemana, combo, ativo from produto where id_estabelecimento = @p0 order by codigo", loja)
         Assert.Equal(2, dt.Rows.Count)
         Assert.Equal({base + 1, "X-BURGUER DA CASA", "UN", CInt(dp), 12.5D, 11D, 13.5D, 12D, 10D, 9D, 14D, 13D, "VENDA", "1234567", "17", CSByte(0), CSByte(1)}, dt.Rows(0).ItemArray)
         Assert.Equal("X-SALADA", dt.Rows(1)("nome"))
@@ -137,7 +112,7 @@ Public Class CatalogTests
         Assert.NotNull(linha(f2, "dgvProdutosBrilatra", base + 2))
         Assert.Null(linha(f2, "dgvProduto", base + 2))
         clicar(f2, "dgvProdutosBrilatra", base + 2)
-        chamar(f2, "btnDelete_Click", Nothing, EventArgs.Empty)
+        Chamar(f2, "btnDelete_Click", Nothing, EventArgs.Empty)
         Assert.True(f2.importSincProdutos())
 
         Assert.Equal({base + 1}, New modelBrilatra.produto().selecionar(loja, "", "", False, 0, Nothing, True).Select(Function(p) p.CODIGO))
@@ -157,9 +132,9 @@ Public Class CatalogTests
         seedProduto(base + 5, "COMBO SOLO " & base, "", "VENDA/COMBO")
         limpeza.Add("delete a from opcaocomboproduto a inner join opcaocombo b on a.idOpcaoCombo = b.idOpcaoCombo where b.codCombo = @p0 + 4")
         limpeza.Add("delete from opcaocombo where codCombo = @p0 + 4")
-        Dim o1 = sql("taltatix", "insert into opcaocombo (codCombo, codproduto, codDepto, descricao, quantidade, qtdeMinima, valorUni, valorTotal, sequencia, cobrarprecoproduto) values (@p0, 0, @p1, 'SABOR', 2, 1, 2.5, 5, 1, 'S'); select last_insert_id()", base + 4, dc).Rows(0)(0)
-        sql("taltatix", "insert into opcaocomboproduto (idOpcaoCombo, codProduto) values (@p0, @p1), (@p0, @p2)", o1, base + 1, base + 2)
-        sql("taltatix", "insert into opcaocombo (codCombo, codproduto, codDepto, descricao, quantidade, qtdeMinima, valorUni, valorTotal, sequencia, cobrarprecoproduto) values (@p0, @p1, null, 'BEBIDA', 1, 1, 0, 0, 2, 'N')", base + 4, base + 3)
+        Dim o1 = Sql("taltatix", "insert into opcaocombo (codCombo, codproduto, codDepto, descricao, quantidade, qtdeMinima, valorUni, valorTotal, sequencia, cobrarprecoproduto) values (@p0, 0, @p1, 'SABOR', 2, 1, 2.5, 5, 1, 'S'); select last_insert_id()", base + 4, dc)
+        Sql("taltatix", "insert into opcaocomboproduto (idOpcaoCombo, codProduto) values (@p0, @p1), (@p0, @p2)", o1, base + 1, base + 2)
+        Sql("taltatix", "insert into opcaocombo (codCombo, codproduto, codDepto, descricao, quantidade, qtdeMinima, valorUni, valorTotal, sequencia, cobrarprecoproduto) values (@p0, @p1, null, 'BEBIDA', 1, 1, 0, 0, 2, 'N')", base + 4, base + 3)
 
         Dim f = abrir("TabCombos")
         clicar(f, "dgvCombos", base + 4)
@@ -167,9 +142,9 @@ Public Class CatalogTests
         ' A second sync replaces the combo's options rather than adding to them.
         Assert.True(f.importSincCombos())
 
-        Dim prods = sql("brilatra", "select codigo, nome, combo from produto where id_estabelecimento = @p0", loja)
+        Dim prods = Linhas("brilatra", "select codigo, nome, combo from produto where id_estabelecimento = @p0", loja)
         Assert.Equal({base + 4, "COMBO PIZZA " & base, CSByte(1)}, prods.Rows.Cast(Of DataRow).Single().ItemArray)
-        Dim opcs = sql("brilatra", "select idproduto, iddepto, nome, quantidademin, quantidademax, sequencia, valor, fracionado, valorprod, " &
+        Dim opcs = Linhas("brilatra", "select idproduto, iddepto, nome, quantidademin, quantidademax, sequencia, valor, fracionado, valorprod, " &
                        "(select group_concat(codproduto order by codproduto) from produtoopcaocombo p where p.idopcaocombo = o.idopcaocombo) " &
                        "from opcaocombo o where id_estabelecimento = @p0 and codcombo = @p1 order by sequencia", loja, base + 4)
         Assert.Equal(2, opcs.Rows.Count)
@@ -186,9 +161,9 @@ Public Class CatalogTests
         Dim d = seedDepto(base Mod 900 + 40, "MASSAS " & base)
         seedProduto(base + 1, "LASANHA", d, "VENDA")
         For Each o In {({base + 1, "ADICIONAIS", 0, 1, 0}), ({base + 2, "QUEIJO EXTRA", 3, 2, base + 1}), ({base + 3, "SEM CEBOLA", 0, 2, 0}), ({base + 4, "BEM PASSADO", 0, 2, 0})}
-            sql("taltatix", "insert into observac (codigo, descricao, valor, qtdeVinculoAoProduto, ProdutoEstoque, nivel, codGrupoobservac) values (@p0, @p1, @p2, 1, 0, @p3, @p4)", o)
+            Sql("taltatix", "insert into observac (codigo, descricao, valor, qtdeVinculoAoProduto, ProdutoEstoque, nivel, codGrupoobservac) values (@p0, @p1, @p2, 1, 0, @p3, @p4)", o)
         Next
-        sql("taltatix", "insert into obsdepto (codobs, coddepto) values (@p0, @p1), (@p2, @p1); insert into obsproduto (codobs, codproduto) values (@p0, @p3), (@p2, @p3), (@p4, @p3)", base + 1, d, base + 3, base + 1, base + 2)
+        Sql("taltatix", "insert into obsdepto (codobs, coddepto) values (@p0, @p1), (@p2, @p1); insert into obsproduto (codobs, codproduto) values (@p0, @p3), (@p2, @p3), (@p4, @p3)", base + 1, d, base + 3, base + 1, base + 2)
         limpeza.Add("delete from observac where codigo between @p0 + 1 and @p0 + 4")
         limpeza.Add("delete from obsdepto where codobs between @p0 + 1 and @p0 + 4")
         limpeza.Add("delete from obsproduto where codobs between @p0 + 1 and @p0 + 4")
@@ -197,12 +172,12 @@ Public Class CatalogTests
         clicar(f, "dgvObservac", base + 1, base + 2, base + 3)
         Assert.True(f.importSincObservacoes())
 
-        Dim obs = sql("brilatra", "select codigo, descricao, valor, grupo, codgrupo from observac where id_estabelecimento = @p0 order by codigo", loja)
+        Dim obs = Linhas("brilatra", "select codigo, descricao, valor, grupo, codgrupo from observac where id_estabelecimento = @p0 order by codigo", loja)
         Assert.Equal({base + 1, "ADICIONAIS", 0D, CSByte(1), 0}, obs.Rows(0).ItemArray)
         Assert.Equal({base + 2, "QUEIJO EXTRA", 3D, CSByte(0), base + 1}, obs.Rows(1).ItemArray)
         Assert.Equal(3, obs.Rows.Count)
         ' Links go with groups and with notes outside a group; a note inside a group is sent without them.
-        Dim vinc = sql("brilatra", "select concat('D', codobs, ':', coddepto) from observacdepto where id_estabelecimento = @p0 union all " &
+        Dim vinc = Linhas("brilatra", "select concat('D', codobs, ':', coddepto) from observacdepto where id_estabelecimento = @p0 union all " &
                        "select concat('P', codobs, ':', codproduto) from observacproduto where id_estabelecimento = @p0", loja)
         Assert.Equal({"D" & (base + 1) & ":" & CInt(d), "D" & (base + 3) & ":" & CInt(d), "P" & (base + 1) & ":" & (base + 1), "P" & (base + 3) & ":" & (base + 1)},
                      vinc.Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).OrderBy(Function(s) s).ToArray)

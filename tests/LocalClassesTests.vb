@@ -3,43 +3,27 @@
 ''' OpcaoComboModel) as the program calls them, against taltatix behind the SQL Server stand-in.
 ''' Rows are seeded through MariaDB with this test's own codes and removed afterwards.
 ''' </summary>
-<Collection("moduloGerenciador")>
 Public Class LocalClassesTests
     Implements IDisposable
 
     Private Shared ReadOnly rnd As New Random()
     Private ReadOnly base As Integer = 600000 + rnd.Next(1, 9999) * 10
     Private ReadOnly limpeza As New List(Of String)
-    Private ReadOnly modulo As Type = GetType(GerenciadorBrilatra.depto).Assembly.GetType("GerenciadorBrilatra.moduloGerenciador")
 
     Public Sub New()
-        Dim udl = Path.Combine(Path.GetDirectoryName(GetType(GerenciadorBrilatra.depto).Assembly.Location), "TALTATIX.UDL")
-        If Not File.Exists(udl) Then File.WriteAllText(udl, "[oledb]" & vbCrLf & "Provider=SQLOLEDB.1;Initial Catalog=taltatix;Data Source=127.0.0.1" & vbCrLf)
+        EscreverUdl()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each s In limpeza
-            sql(s, base)
+            Sql("taltatix", s, base)
         Next
     End Sub
-
-    Private Shared Function sql(texto As String, ParamArray valores() As Object) As DataTable
-        Using con As New MySqlConnector.MySqlConnection("server=127.0.0.1;port=3306;user id=brilatra;password=brilatra;database=taltatix")
-            con.Open()
-            Dim cmd As New MySqlConnector.MySqlCommand(texto, con)
-            For i = 0 To valores.Length - 1
-                cmd.Parameters.AddWithValue("@p" & i, valores(i))
-            Next
-            Dim dt As New DataTable
-            dt.Load(cmd.ExecuteReader())
-            Return dt
-        End Using
-    End Function
 
     ''' <summary>A department with code "  9nn", replacing any row left with that code.</summary>
     Private Function depto(n As Integer, nome As String, finalidade As String, situacao As String) As String
         Dim cod = CStr(950 + n)
-        sql("delete from depto where codigo = @p0; insert into depto (codigo, nome, finalidade, situacao, completa1und, deptosVinculados) values (@p0, @p1, @p2, @p3, 'N', '  1')", cod, nome, finalidade, situacao)
+        Sql("taltatix", "delete from depto where codigo = @p0; insert into depto (codigo, nome, finalidade, situacao, completa1und, deptosVinculados) values (@p0, @p1, @p2, @p3, 'N', '  1')", cod, nome, finalidade, situacao)
         limpeza.Add("delete from depto where codigo = '" & cod & "'")
         Return cod
     End Function
@@ -48,7 +32,7 @@ Public Class LocalClassesTests
     Private Sub produtos(depart As String)
         Dim fins = {"VENDA", "brilatra", "VENDA/COMBO", "ENTRADA"}
         For i = 1 To 4
-            sql("insert into produto (codigo, nome, depart, finalidade, pvenda, pvenda2, epreco, precoweb, vendaporfracao, descric) values (@p0, @p1, @p2, @p3, 12.5, 11, 13.5, 14, 'SNS', 'desc')",
+            Sql("taltatix", "insert into produto (codigo, nome, depart, finalidade, pvenda, pvenda2, epreco, precoweb, vendaporfracao, descric) values (@p0, @p1, @p2, @p3, 12.5, 11, 13.5, 14, 'SNS', 'desc')",
                 base + i, "Tds " & base & " " & i, depart, fins(i - 1))
         Next
         limpeza.Add("delete from produto where codigo between @p0 + 1 and @p0 + 9")
@@ -95,11 +79,11 @@ Public Class LocalClassesTests
     <Fact>
     Public Sub FormaPgtoNovaTemOCodigoSeguinteDaLojaAlinhadoEmTres()
         Dim idForma = base + 7
-        sql("insert into ticket (codigo, codloja, nome, bairro) values ('  9', @p0, 'DINHEIRO', 'DINHEIRO'), (' 12', @p0, 'VISA', 'CARTAO')", base)
+        Sql("taltatix", "insert into ticket (codigo, codloja, nome, bairro) values ('  9', @p0, 'DINHEIRO', 'DINHEIRO'), (' 12', @p0, 'VISA', 'CARTAO')", base)
         limpeza.Add("delete from ticket where codloja = @p0 or idformabrilatra = @p0 + 7")
         Dim f As New GerenciadorBrilatra.formaPgto
         Assert.True(f.cadastraFormaBrilatra(idForma, "ELO TDS"))
-        Dim nova = sql("select codigo, banco, codfinalizadora from ticket where codloja = @p0 and idformabrilatra = @p1", base, idForma)
+        Dim nova = Linhas("taltatix", "select codigo, banco, codfinalizadora from ticket where codloja = @p0 and idformabrilatra = @p1", base, idForma)
         Assert.Equal(" 13", nova.Rows(0)("codigo"))
         Assert.Equal("999", nova.Rows(0)("banco"))
 
@@ -109,18 +93,18 @@ Public Class LocalClassesTests
         Assert.Equal(idForma, f.idFormaBrilatra)
         ' Already registered: nothing more is inserted.
         Assert.True(f.cadastraFormaBrilatra(idForma, "OUTRA"))
-        Assert.Equal(1, sql("select * from ticket where codloja = @p0 and idformabrilatra = @p1", base, idForma).Rows.Count)
+        Assert.Equal(1, Linhas("taltatix", "select * from ticket where codloja = @p0 and idformabrilatra = @p1", base, idForma).Rows.Count)
     End Sub
 
     <Fact>
     Public Sub ClienteInseridoNaLojaEAtualizadoComCelularNoFoneVazio()
-        Dim antes = modulo.GetField("codloja").GetValue(Nothing)
-        modulo.GetField("codloja").SetValue(Nothing, base)
+        Dim antes = Modulo.GetField("codloja").GetValue(Nothing)
+        Modulo.GetField("codloja").SetValue(Nothing, base)
         Try
             Dim c As New GerenciadorBrilatra.cliente With {.nome = "Cliente Tds", .fone = "(11) 3333-4444", .celular = "", .cep = "01.234-567", .cpf = "123.456.789-09"}
             Assert.True(c.inserir())
             limpeza.Add("delete from clientes where codloja = @p0")
-            Dim r = sql("select * from clientes where codigo = @p0", c.codigo).Rows(0)
+            Dim r = Linhas("taltatix", "select * from clientes where codigo = @p0", c.codigo).Rows(0)
             Assert.Equal(base, r("codloja"))
             Assert.Equal("Cliente Tds", r("nome"))
             Assert.Equal("1133334444", r("fone"))
@@ -129,19 +113,19 @@ Public Class LocalClassesTests
             c.fone = ""
             c.celular = "(11) 99999-8888"
             Assert.True(c.atualizar())
-            Assert.Equal("11999998888", sql("select fone from clientes where codigo = @p0", c.codigo).Rows(0)(0))
+            Assert.Equal("11999998888", Sql("taltatix", "select fone from clientes where codigo = @p0", c.codigo))
             c.codigo = -1
             Assert.False(c.atualizar())
         Finally
-            modulo.GetField("codloja").SetValue(Nothing, antes)
+            Modulo.GetField("codloja").SetValue(Nothing, antes)
         End Try
     End Sub
 
     <Fact>
     Public Sub ObservacaoComDeptosEProdutosVinculados()
         Dim dep = depto(1, "TDS OBS", "SAIDA", "ATIVO")
-        sql("insert into observac (codigo, descricao, valor, qtdeVinculoAoProduto, ProdutoEstoque, nivel, codGrupoobservac) values (@p0 + 1, 'BORDA TDS', 4.5, 1.5, 77, null, null)", base)
-        sql("insert into obsdepto (codobs, coddepto) values (@p0 + 1, @p1); insert into obsproduto (codobs, codproduto) values (@p0 + 1, @p0 + 2)", base, dep)
+        Sql("taltatix", "insert into observac (codigo, descricao, valor, qtdeVinculoAoProduto, ProdutoEstoque, nivel, codGrupoobservac) values (@p0 + 1, 'BORDA TDS', 4.5, 1.5, 77, null, null)", base)
+        Sql("taltatix", "insert into obsdepto (codobs, coddepto) values (@p0 + 1, @p1); insert into obsproduto (codobs, codproduto) values (@p0 + 1, @p0 + 2)", base, dep)
         limpeza.Add("delete from observac where codigo = @p0 + 1; delete from obsdepto where codobs = @p0 + 1; delete from obsproduto where codobs = @p0 + 1")
         Dim o As New GerenciadorBrilatra.observacao
         Assert.True(o.selecionar(base + 1))
@@ -165,10 +149,10 @@ Public Class LocalClassesTests
     Public Sub OpcoesComboEmSequenciaComProdutosDoDeptoOuFixo()
         Dim dep = depto(1, "TDS COMBO", "SAIDA", "ATIVO")
         produtos(dep)
-        sql("insert into opcaocombo (codCombo, codproduto, codDepto, descricao, quantidade, qtdeMinima, valorUni, valorTotal, sequencia, cobrarprecoproduto) values " &
+        Sql("taltatix", "insert into opcaocombo (codCombo, codproduto, codDepto, descricao, quantidade, qtdeMinima, valorUni, valorTotal, sequencia, cobrarprecoproduto) values " &
             "(@p0 + 3, null, @p1, 'SABOR', 2, 1, 2.5, 5, 2, 'S'), (@p0 + 3, @p0 + 2, null, 'BEBIDA', 1, 1, 0, 0, 1, 'N')", base, dep)
-        Dim idSabor = sql("select idOpcaoCombo from opcaocombo where codCombo = @p0 + 3 and sequencia = 2", base).Rows(0)(0)
-        sql("insert into opcaocomboproduto (idOpcaoCombo, codProduto) values (@p0, @p1), (@p0, @p2)", idSabor, base + 1, base + 4)
+        Dim idSabor = Sql("taltatix", "select idOpcaoCombo from opcaocombo where codCombo = @p0 + 3 and sequencia = 2", base)
+        Sql("taltatix", "insert into opcaocomboproduto (idOpcaoCombo, codProduto) values (@p0, @p1), (@p0, @p2)", idSabor, base + 1, base + 4)
         limpeza.Add("delete from opcaocomboproduto where idOpcaoCombo in (select idOpcaoCombo from opcaocombo where codCombo = @p0 + 3); delete from opcaocombo where codCombo = @p0 + 3")
 
         Dim opcoes = New GerenciadorBrilatra.OpcaoComboModel().selecionaOpcoesCombo(base + 3)
@@ -183,7 +167,7 @@ Public Class LocalClassesTests
 
     <Fact>
     Public Sub ErroDoBancoChegaNaMensagemDoChamador()
-        sql("insert into ticket (codigo, codloja, nome, bairro) values ('  1', @p0, 'DINHEIRO', 'DINHEIRO')", base)
+        Sql("taltatix", "insert into ticket (codigo, codloja, nome, bairro) values ('  1', @p0, 'DINHEIRO', 'DINHEIRO')", base)
         limpeza.Add("delete from ticket where codloja = @p0 or idformabrilatra = @p0 + 8")
         ' A name longer than the column fails in the database.
         Dim ex = Assert.ThrowsAny(Of Exception)(Sub() Call New GerenciadorBrilatra.formaPgto().cadastraFormaBrilatra(base + 8, New String("X"c, 80)))

@@ -4,57 +4,31 @@
 ''' program's own code.
 ''' </summary>
 Public Class OrderTests
-    Private Shared ReadOnly programa As Reflection.Assembly = GetType(GerenciadorBrilatra.entrega).Assembly
-    Private Shared ReadOnly modulo As Type = programa.GetType("GerenciadorBrilatra.moduloGerenciador")
     ' Point-of-sale codes of this class's products (8601 burger, 8602 soda, 8603 combo) and add-ons.
     Private Const BURGER = 8601, REFRI = 8602, COMBO = 8603, BACON = 8611, CHEDDAR = 8612
 
     Shared Sub New()
-        File.WriteAllText(Path.Combine(Path.GetDirectoryName(programa.Location), "TALTATIX.UDL"),
-                          "[oledb]" & vbCrLf & "Provider=SQLOLEDB.1;Initial Catalog=taltatix;Data Source=127.0.0.1" & vbCrLf)
+        EscreverUdl()
         For Each p In {({BURGER, "X-BURGUER"}), ({REFRI, "REFRIGERANTE"}), ({COMBO, "COMBO FAMILIA"})}
-            exec("taltatix", "replace into produto (codigo, nome, depart, fiscal, finalidade, impresso, impresse, cozinha, cozinhe) values (@p0, @p1, '  1', 'T01', 'VENDA', 'N', 'N', 'S', 'N')", p(0), p(1))
+            Sql("taltatix", "replace into produto (codigo, nome, depart, fiscal, finalidade, impresso, impresse, cozinha, cozinhe) values (@p0, @p1, '  1', 'T01', 'VENDA', 'N', 'N', 'S', 'N')", p(0), p(1))
         Next
-        exec("taltatix", "replace into observac (codigo, descricao, valor, qtdeVinculoAoProduto, ProdutoEstoque) values (@p0, 'BACON', 3, 1, 0), (@p1, 'CHEDDAR', 2, 0, 0)", BACON, CHEDDAR)
+        Sql("taltatix", "replace into observac (codigo, descricao, valor, qtdeVinculoAoProduto, ProdutoEstoque) values (@p0, 'BACON', 3, 1, 0), (@p1, 'CHEDDAR', 2, 0, 0)", BACON, CHEDDAR)
     End Sub
-
-    Private Shared Function exec(banco As String, sql As String, ParamArray p() As Object) As Object
-        Using cn As New MySqlConnector.MySqlConnection("server=127.0.0.1;port=3306;user id=brilatra;password=brilatra;database=" & banco)
-            cn.Open()
-            Dim cmd As New MySqlConnector.MySqlCommand(sql, cn)
-            For i = 0 To p.Length - 1
-                cmd.Parameters.AddWithValue("@p" & i, p(i))
-            Next
-            Return cmd.ExecuteScalar()
-        End Using
-    End Function
-
-    Private Shared Function linhas(banco As String, sql As String, ParamArray p() As Object) As DataTable
-        Using cn As New MySqlConnector.MySqlConnection("server=127.0.0.1;port=3306;user id=brilatra;password=brilatra;database=" & banco)
-            Dim cmd As New MySqlConnector.MySqlCommand(sql, cn)
-            For i = 0 To p.Length - 1
-                cmd.Parameters.AddWithValue("@p" & i, p(i))
-            Next
-            Dim t As New DataTable
-            Call New MySqlConnector.MySqlDataAdapter(cmd).Fill(t)
-            Return t
-        End Using
-    End Function
 
     ''' <summary>A new store on the platform with its products, printing to caminho; it becomes estabBrilatra.</summary>
     Private Shared Function novaLoja(taltatix As String, Optional caminho As String = "") As modelBrilatra.Estabelecimento
-        Dim idImp = exec("brilatra", "insert into impressora (caminho) values (@p0); select last_insert_id()", caminho)
-        Dim id = exec("brilatra", "insert into estabelecimento (nome, situacao, taltatix, maquino_moventra, imprimirComandoEntrega, idImpressora) values ('Loja Pedidos', 'ABERTO', @p0, 3, 'S', @p1); select last_insert_id()", taltatix, idImp)
-        exec("brilatra", "insert into produto (id_estabelecimento, codigo, nome, combo) values (@p0, @p1, 'X-BURGUER', 0), (@p0, @p2, 'REFRIGERANTE', 0), (@p0, @p3, 'COMBO FAMILIA', 1)", id, BURGER, REFRI, COMBO)
+        Dim idImp = Sql("brilatra", "insert into impressora (caminho) values (@p0); select last_insert_id()", caminho)
+        Dim id = Sql("brilatra", "insert into estabelecimento (nome, situacao, taltatix, maquino_moventra, imprimirComandoEntrega, idImpressora) values ('Loja Pedidos', 'ABERTO', @p0, 3, 'S', @p1); select last_insert_id()", taltatix, idImp)
+        Sql("brilatra", "insert into produto (id_estabelecimento, codigo, nome, combo) values (@p0, @p1, 'X-BURGUER', 0), (@p0, @p2, 'REFRIGERANTE', 0), (@p0, @p3, 'COMBO FAMILIA', 1)", id, BURGER, REFRI, COMBO)
         Dim loja As New modelBrilatra.Estabelecimento
         loja.SelecionaEstabelecimento(id)
-        modulo.GetProperty("estabBrilatra").SetValue(Nothing, loja)
-        modulo.GetField("codloja").SetValue(Nothing, 1)
+        Modulo.GetProperty("estabBrilatra").SetValue(Nothing, loja)
+        Modulo.GetField("codloja").SetValue(Nothing, 1)
         Return loja
     End Function
 
     Private Shared Function novoCliente(nome As String, tel As String) As Integer
-        Return exec("brilatra", "insert into cliente (nome, email, tel, cel, cpf, ender, numero, complemento, bairro, cidade, referencia) values (@p0, 'cli@example.com', @p1, '', '123.456.789-09', 'Rua das Flores', '10', 'Apto 2', 'Centro', 'Cidade', 'Perto da praça'); select last_insert_id()", nome, tel)
+        Return Sql("brilatra", "insert into cliente (nome, email, tel, cel, cpf, ender, numero, complemento, bairro, cidade, referencia) values (@p0, 'cli@example.com', @p1, '', '123.456.789-09', 'Rua das Flores', '10', 'Apto 2', 'Centro', 'Cidade', 'Perto da praça'); select last_insert_id()", nome, tel)
     End Function
 
     ''' <summary>
@@ -63,15 +37,15 @@ Public Class OrderTests
     ''' </summary>
     Private Shared Function novoPedido(loja As Integer, cliente As Integer, Optional endereco As String = "Rua das Flores", Optional fone As String = "11999990000",
                                        Optional expirado As Boolean = False, Optional produto As Integer = BURGER) As Integer
-        Dim forma = exec("brilatra", "insert into formapagamento (idFormaTaltatix, nome) values ('01', 'Dinheiro'); select last_insert_id()")
-        Dim cod As Integer = exec("brilatra", "insert into pedido (id_estabelecimento, idcliente, idformapgto, data, endereco, numero, complemento, bairro, referencia, telefoneContato, subtotal, taxa, desconto, total, troco, valorPgto, expirado) " &
+        Dim forma = Sql("brilatra", "insert into formapagamento (idFormaTaltatix, nome) values ('01', 'Dinheiro'); select last_insert_id()")
+        Dim cod As Integer = Sql("brilatra", "insert into pedido (id_estabelecimento, idcliente, idformapgto, data, endereco, numero, complemento, bairro, referencia, telefoneContato, subtotal, taxa, desconto, total, troco, valorPgto, expirado) " &
                                   "values (@p0, @p1, @p2, now(), @p3, '10', 'Apto 2', 'Centro', 'Portão azul', @p4, 41, 5, 1, 45, 5, 50, @p5); select last_insert_id()", loja, cliente, forma, endereco, fone, expirado)
         Dim item = Function(codigo As Integer, qtd As Decimal, valor As Decimal, vinculo As Integer, pai As Integer) As Integer
-                       Return exec("brilatra", "insert into pedidoitem (codpedido, idPedidoItemPai, codigo, qtd, valor, total, obs, vinculo) values (@p0, @p1, @p2, @p3, @p4, @p3 * @p4, @p5, @p6); select last_insert_id()",
+                       Return Sql("brilatra", "insert into pedidoitem (codpedido, idPedidoItemPai, codigo, qtd, valor, total, obs, vinculo) values (@p0, @p1, @p2, @p3, @p4, @p3 * @p4, @p5, @p6); select last_insert_id()",
                                    cod, pai, codigo, qtd, valor, IIf(codigo = produto And pai = 0, "sem cebola", ""), vinculo)
                    End Function
         Dim adicional = Sub(idItem As Integer, codobs As Integer, nome As String, quant As Decimal)
-                            exec("brilatra", "insert into pedidoitemadicional (idPedidoItem, codobs, descricao, quant, valor) values (@p0, @p1, @p2, @p3, 2)", idItem, codobs, nome, quant)
+                            Sql("brilatra", "insert into pedidoitemadicional (idPedidoItem, codobs, descricao, quant, valor) values (@p0, @p1, @p2, @p3, 2)", idItem, codobs, nome, quant)
                         End Sub
         Dim idBurger = item(produto, 2, 10, 0, 0)
         adicional(idBurger, BACON, "BACON", 1)
@@ -89,7 +63,7 @@ Public Class OrderTests
     End Function
 
     Private Shared Function status(cod As Integer) As String
-        Return exec("brilatra", "select statusImportacao from pedido where codpedido=@p0", cod)
+        Return Sql("brilatra", "select statusImportacao from pedido where codpedido=@p0", cod)
     End Function
 
     <Fact>
@@ -103,7 +77,7 @@ Public Class OrderTests
         Assert.Equal({cod1, cod2}, lista.Select(Function(p) p.codpedido).ToArray)
         Assert.True(New GerenciadorBrilatra.entrega().importarListaPedidosPDK(lista))
 
-        Dim ent = linhas("taltatix", "select * from entrega where numeropedidoDelivery in (@p0, @p1) order by identrega", cod1.ToString, cod2.ToString)
+        Dim ent = Linhas("taltatix", "select * from entrega where numeropedidoDelivery in (@p0, @p1) order by identrega", cod1.ToString, cod2.ToString)
         Assert.Equal(2, ent.Rows.Count)
         Dim e = ent.Rows(0)
         Assert.Equal("Maria Importada", e("nomcliente"))
@@ -113,9 +87,9 @@ Public Class OrderTests
         Assert.Equal("S", e("pedidoFinalizado"))
         ' The same platform customer is linked once to one point-of-sale customer.
         Assert.Equal(e("cliente"), ent.Rows(1)("cliente"))
-        Assert.Equal(1L, exec("taltatix", "select count(*) from clientes where codigo=@p0 and nome='Maria Importada'", e("cliente")))
+        Assert.Equal(1L, Sql("taltatix", "select count(*) from clientes where codigo=@p0 and nome='Maria Importada'", e("cliente")))
 
-        Dim mov = linhas("taltatix", "select * from moventra where id_entrega=@p0 order by idmoventra", e("identrega"))
+        Dim mov = Linhas("taltatix", "select * from moventra where id_entrega=@p0 order by idmoventra", e("identrega"))
         Assert.Equal({"A", "B", "B", "C", "D", "E"}, mov.Rows.Cast(Of DataRow)().Select(Function(r) r("indiceagru").ToString).ToArray)
         Assert.All(mov.Rows.Cast(Of DataRow)(), Sub(r) Assert.Equal(e("numero"), r("numero")))
         Assert.Equal({BURGER, REFRI, REFRI, COMBO, BURGER, REFRI}, mov.Rows.Cast(Of DataRow)().Select(Function(r) CInt(r("produto"))).ToArray)
@@ -123,12 +97,12 @@ Public Class OrderTests
         Assert.Equal(mov.Rows(3)("idmoventra"), mov.Rows(4)("idcombo"))
         Assert.Equal(mov.Rows(3)("idmoventra"), mov.Rows(5)("idcombo"))
         Assert.Equal("sem cebola\BACON\2-CHEDDAR", mov.Rows(0)("obs"))
-        Dim obs = linhas("taltatix", "select o.idmoventra, o.codobs, o.quantidade from obslancada o inner join moventra m on m.idmoventra=o.idmoventra where m.id_entrega=@p0 order by o.idobslancada", e("identrega"))
+        Dim obs = Linhas("taltatix", "select o.idmoventra, o.codobs, o.quantidade from obslancada o inner join moventra m on m.idmoventra=o.idmoventra where m.id_entrega=@p0 order by o.idobslancada", e("identrega"))
         Assert.Equal({BACON, CHEDDAR, BACON}, obs.Rows.Cast(Of DataRow)().Select(Function(r) CInt(r("codobs"))).ToArray)
         Assert.Equal(mov.Rows(4)("idmoventra"), obs.Rows(2)("idmoventra"))
 
         Assert.Equal("S", status(cod1))
-        Assert.Equal(CInt(e("numero")), exec("brilatra", "select codPedidoTaltatix from pedido where codpedido=@p0", cod1))
+        Assert.Equal(CInt(e("numero")), Sql("brilatra", "select codPedidoTaltatix from pedido where codpedido=@p0", cod1))
         Assert.Empty(pendentes(loja))
     End Sub
 
@@ -136,78 +110,21 @@ Public Class OrderTests
     Public Sub PedidoComProdutoAusenteNoPdvNaoEhImportado()
         Dim loja = novaLoja("S")
         Dim cod = novoPedido(loja.id_estabelecimento, novoCliente("João Sem Produto", "1100000000"), produto:=8699)
-        exec("brilatra", "insert into produto (id_estabelecimento, codigo, nome) values (@p0, 8699, 'FORA DO PDV')", loja.id_estabelecimento)
+        Sql("brilatra", "insert into produto (id_estabelecimento, codigo, nome) values (@p0, 8699, 'FORA DO PDV')", loja.id_estabelecimento)
 
         Assert.ThrowsAny(Of Exception)(Function() New GerenciadorBrilatra.entrega().importarListaPedidosPDK(pendentes(loja)))
-        Assert.Equal(0L, exec("taltatix", "select count(*) from entrega where numeropedidoDelivery=@p0", cod.ToString))
+        Assert.Equal(0L, Sql("taltatix", "select count(*) from entrega where numeropedidoDelivery=@p0", cod.ToString))
         Assert.Equal("N", status(cod))
     End Sub
-
-    ''' <summary>frmPrincipal's default instance, the one ControlPedido and frmAndamento reach.</summary>
-    Private Shared Function principal() As GerenciadorBrilatra.frmPrincipal
-        Dim forms = programa.GetType("GerenciadorBrilatra.My.MyProject").GetProperty("Forms", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
-        Return forms.GetType.GetProperty("frmPrincipal").GetValue(forms)
-    End Function
-
-    Private Shared Function chamar(alvo As Object, metodo As String, ParamArray args() As Object) As Object
-        Return alvo.GetType.GetMethod(metodo, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).Invoke(alvo, args)
-    End Function
-
-    Private Shared Function controle(alvo As Object, nome As String) As Object
-        Return alvo.GetType.GetProperty(nome, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).GetValue(alvo)
-    End Function
-
-    ''' <summary>
-    ''' Runs acao while a watcher answers each message box Yes and hands each other modal window to
-    ''' dialogo, as a user would; returns the message boxes' texts.
-    ''' </summary>
-    Private Shared Function comDialogos(acao As Action, Optional dialogo As Action(Of Form) = Nothing) As List(Of String)
-        Dim textos As New List(Of String)
-        Dim fim As Boolean = False
-        Dim vistos As New HashSet(Of Form)
-        Dim w As New Threading.Thread(
-            Sub()
-                While Not fim
-                    Threading.Thread.Sleep(200)
-                    Dim abertos() As Form = {}
-                    Try
-                        abertos = Application.OpenForms.Cast(Of Form).ToArray
-                    Catch
-                    End Try
-                    For Each f In abertos.Where(Function(x) x.IsHandleCreated AndAlso x.Visible AndAlso x.Modal AndAlso vistos.Add(x))
-                        If f.GetType.Name.Contains("MessageBox") Then
-                            textos.Add(String.Join("|", f.GetType.GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
-                                                   Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) c.GetValue(f))))
-                            f.BeginInvoke(Sub() f.DialogResult = DialogResult.Yes)
-                        ElseIf dialogo IsNot Nothing Then
-                            f.BeginInvoke(Sub() dialogo(f))
-                        End If
-                    Next
-                End While
-            End Sub)
-        w.IsBackground = True
-        w.Start()
-        Try
-            acao()
-        Finally
-            fim = True
-            w.Join()
-        End Try
-        Return textos
-    End Function
 
     <Fact>
     Public Sub PedidoDeOutraLojaMarcadoEImpresso()
         Dim ticket = Path.GetTempFileName()
         Dim loja = novaLoja("N", ticket)
         Dim cod = novoPedido(loja.id_estabelecimento, novoCliente("Ana Impressa", "1122223333"))
-        Dim frm = principal()
+        Dim frm = Principal()
 
-        ' pedidoImportacao runs on its own thread, as TimerImportarPedido starts it.
-        Dim t As New Threading.Thread(Sub() chamar(frm, "pedidoImportacao"))
-        frm.GetType.GetField("threadEnvioPedido", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(frm, t)
-        t.Start()
-        t.Join()
+        Importar(frm)
 
         Assert.Equal("S", status(cod))
         Dim texto = Text.Encoding.GetEncoding(850).GetString(File.ReadAllBytes(ticket))
@@ -224,12 +141,12 @@ Public Class OrderTests
         Dim loja = novaLoja("N")
         Dim a = novoPedido(loja.id_estabelecimento, novoCliente("Carlos Busca", "1140001000"), "Avenida Paulista", "11911112222")
         Dim b = novoPedido(loja.id_estabelecimento, novoCliente("Beatriz Busca", "1140002000"), "Rua Augusta", "11933334444")
-        Dim frm = principal()
-        Dim painel As FlowLayoutPanel = controle(frm, "FlpanelPedidos")
+        Dim frm = Principal()
+        Dim painel As FlowLayoutPanel = Membro(frm, "FlpanelPedidos")
         Dim achados = Function(radio As String, texto As String) As Integer()
-                          CType(controle(frm, radio), RadioButton).Checked = True
-                          CType(controle(frm, "txtPesquisa"), TextBox).Text = texto
-                          Assert.Empty(comDialogos(Sub() chamar(frm, "AtualizaPedidosDia")))
+                          CType(Membro(frm, radio), RadioButton).Checked = True
+                          CType(Membro(frm, "txtPesquisa"), TextBox).Text = texto
+                          Assert.Empty(ComDialogos(Sub() Chamar(frm, "AtualizaPedidosDia")))
                           Return painel.Controls.Cast(Of GerenciadorBrilatra.ControlPedido).Select(Function(c) c.CPCodPedido).ToArray
                       End Function
 
@@ -239,7 +156,7 @@ Public Class OrderTests
         Assert.Equal({a}, achados("rdTelefone", "40001000"))
         Assert.Equal({b}, achados("rdNpedido", b.ToString))
         Assert.Equal({a, b}, achados("rdCliente", ""))
-        Assert.Equal("Faturamento: R$" & FormatNumber(90, 2), CType(controle(frm, "lblTotalFaturamento"), Label).Text)
+        Assert.Equal("Faturamento: R$" & FormatNumber(90, 2), CType(Membro(frm, "lblTotalFaturamento"), Label).Text)
     End Sub
 
     <Fact>
@@ -248,11 +165,11 @@ Public Class OrderTests
         Dim cod = novoPedido(loja.id_estabelecimento, novoCliente("Rita Andamento", "1160000000"))
         Dim p As New modelBrilatra.pedido(Nothing)
         p.selecionarPedido(cod)
-        Dim painel As FlowLayoutPanel = controle(principal(), "FlpanelPedidos")
+        Dim painel As FlowLayoutPanel = Membro(Principal(), "FlpanelPedidos")
         painel.Controls.Add(New GerenciadorBrilatra.ControlPedido(p))
 
         For Each etapa In {"EM PRODUÇÃO", "SAIU P/ ENTREGA", "FINALIZADO"}
-            chamar(New GerenciadorBrilatra.frmAndamento(p), "btProxAndamento_Click", Nothing, EventArgs.Empty)
+            Chamar(New GerenciadorBrilatra.frmAndamento(p), "btProxAndamento_Click", Nothing, EventArgs.Empty)
             Assert.Equal(etapa, painel.Controls.Find("lblStatus" & cod, True).First.Text)
         Next
         Dim salvo As New modelBrilatra.pedido(Nothing)
@@ -269,18 +186,18 @@ Public Class OrderTests
         Dim aceito = novoPedido(loja.id_estabelecimento, cli)
         Dim expirado = novoPedido(loja.id_estabelecimento, cli, expirado:=True)
         Dim lista = pendentes(loja)
-        Dim autorizacao = Function(cod As Integer) exec("brilatra", "select concat(autorizacaoLoja, '|', msgAutorizacao_rejeicao) from pedido where codpedido=@p0", cod)
-        Dim clicar = Sub(f As Form, botao As String) CType(controle(f, botao), Button).PerformClick()
+        Dim autorizacao = Function(cod As Integer) Sql("brilatra", "select concat(autorizacaoLoja, '|', msgAutorizacao_rejeicao) from pedido where codpedido=@p0", cod)
+        Dim clicar = Sub(f As Form, botao As String) CType(Membro(f, botao), Button).PerformClick()
 
-        Dim msgs = comDialogos(Sub() Call New GerenciadorBrilatra.frmAutorizacaoPedido(lista(0)).ShowDialog(), Sub(f) clicar(f, "btnAceitar"))
+        Dim msgs = ComDialogos(Sub() Call New GerenciadorBrilatra.frmAutorizacaoPedido(lista(0)).ShowDialog(), Sub(f) clicar(f, "btnAceitar"))
         Assert.Empty(msgs)
         Assert.Equal("S|", autorizacao(aceito))
 
         ' Aceitar is refused for the expired order, which stays open until it is rejected with a reason.
-        msgs = comDialogos(Sub() Call New GerenciadorBrilatra.frmAutorizacaoPedido(lista(1)).ShowDialog(),
+        msgs = ComDialogos(Sub() Call New GerenciadorBrilatra.frmAutorizacaoPedido(lista(1)).ShowDialog(),
                            Sub(f)
                                If TypeOf f Is GerenciadorBrilatra.frmRejeicao Then
-                                   CType(controle(f, "cboMotivo"), ComboBox).Text = "Fora da área"
+                                   CType(Membro(f, "cboMotivo"), ComboBox).Text = "Fora da área"
                                    clicar(f, "btnConfirmar")
                                Else
                                    clicar(f, "btnAceitar")

@@ -2,97 +2,27 @@
 ''' Jobs 2, 9, 11, 12 and 13 through the forms' and frmPrincipal's own code, against the platform's
 ''' database (modelBrilatra). Each test seeds a store of its own and sets moduloGerenciador to it.
 ''' </summary>
-<Collection("moduloGerenciador")>
 Public Class StoreTests
-    Private Const Flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Static Or
-                          Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic
-    Private Shared ReadOnly Modulo As Type = GetType(GerenciadorBrilatra.frmPrincipal).Assembly.GetType("GerenciadorBrilatra.moduloGerenciador")
-
-    ''' <summary>
-    ''' MsgBox and ShowDialog block under Xvfb: a timer running in their modal loop records each
-    ''' message (or the dialog's type name) and closes it. Where a message is followed by End,
-    ''' which would end the test runner, the timer throws from the loop instead (texts in
-    ''' abortarEm): the exception leaves MsgBox and reaches the caller's Catch.
-    ''' </summary>
-    Private Class Dialogos
-        Implements IDisposable
-        Public ReadOnly Vistos As New List(Of String)
-        Private ReadOnly abortarEm() As String
-        Private timer As Timer
-
-        Public Sub New(ParamArray abortarEm() As String)
-            Me.abortarEm = abortarEm
-            Vigiar()
-        End Sub
-
-        Private Sub Vigiar()
-            timer = New Timer With {.Interval = 100}
-            AddHandler timer.Tick, AddressOf Tick
-            timer.Start()
-        End Sub
-
-        Private Sub Tick(sender As Object, e As EventArgs)
-            For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal AndAlso Not x.InvokeRequired).ToList
-                Dim campo = f.GetType.GetField("msgbox_text", Flags)
-                Dim texto As String = If(campo Is Nothing, f.GetType.Name, CStr(campo.GetValue(f)))
-                Vistos.Add(texto)
-                f.Close()
-                If abortarEm.Any(Function(a) texto.StartsWith(a)) Then
-                    ' An exception thrown from a tick leaves that timer stuck; a new one takes over.
-                    timer.Stop()
-                    Vigiar()
-                    Throw New OperationCanceledException(texto)
-                End If
-            Next
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            timer.Stop()
-            timer.Dispose()
-        End Sub
-    End Class
-
-    Private Shared Function Sql(texto As String, ParamArray valores() As Object) As Object
-        Using cn As New MySqlConnector.MySqlConnection(modelBrilatra.conexao.cnmySQL)
-            cn.Open()
-            Dim cmd As New MySqlConnector.MySqlCommand(texto, cn)
-            For i = 0 To valores.Length - 1
-                cmd.Parameters.AddWithValue("@p" & i, valores(i))
-            Next
-            If texto.StartsWith("select") Then Return cmd.ExecuteScalar
-            cmd.ExecuteNonQuery()
-            Return CInt(cmd.LastInsertedId)
-        End Using
-    End Function
-
     ''' <summary>
     ''' A new store (taltatix "N"), loaded as the program loads it and set in moduloGerenciador.
     ''' </summary>
     Private Shared Function NovaLoja(Optional auto As String = "N", Optional situacao As String = "ABERTO") As modelBrilatra.Estabelecimento
-        Dim id = Sql("insert into estabelecimento (nome, cnpj, situacao, aberturaFechamentoAuto) values (@p0, '12.345.678/0001-95', @p1, @p2)",
+        Dim id As Integer = Sql("brilatra", "insert into estabelecimento (nome, cnpj, situacao, aberturaFechamentoAuto) values (@p0, '12.345.678/0001-95', @p1, @p2); select last_insert_id()",
                      "Loja " & Guid.NewGuid.ToString("N"), situacao, auto)
         Dim loja As New modelBrilatra.Estabelecimento
         loja.SelecionaEstabelecimento(id)
-        Modulo.GetProperty("estabBrilatra", Flags).SetValue(Nothing, loja)
-        Modulo.GetField("id_estabelecimento", Flags).SetValue(Nothing, id)
-        Modulo.GetField("cnpj", Flags).SetValue(Nothing, "12345678000195")
-        Modulo.GetField("aplicacao", Flags).SetValue(Nothing, "P")
+        Modulo.GetProperty("estabBrilatra").SetValue(Nothing, loja)
+        Modulo.GetField("id_estabelecimento").SetValue(Nothing, id)
+        Modulo.GetField("cnpj").SetValue(Nothing, "12345678000195")
+        Modulo.GetField("aplicacao").SetValue(Nothing, "P")
         Return loja
     End Function
-
-    Private Shared Function Membro(o As Object, nome As String) As Object
-        Return o.GetType.GetProperty(nome, Flags).GetValue(o)
-    End Function
-
-    Private Shared Sub Chamar(o As Object, metodo As String, ParamArray args() As Object)
-        o.GetType.GetMethod(metodo, Flags).Invoke(o, args)
-    End Sub
 
     Private Shared Sub Clique(o As Object, metodo As String)
         Chamar(o, metodo, Nothing, EventArgs.Empty)
     End Sub
 
-    Private Shared Function Linhas(grade As DataGridView, ParamArray colunas() As Integer) As String()
+    Private Shared Function Celulas(grade As DataGridView, ParamArray colunas() As Integer) As String()
         Return grade.Rows.Cast(Of DataGridViewRow).Select(Function(r) String.Join(" ", colunas.Select(Function(c) r.Cells(c).Value))).ToArray
     End Function
 
@@ -101,10 +31,10 @@ Public Class StoreTests
         Dim outra = NovaLoja()
         Dim loja = NovaLoja()
         Dim sufixo = Guid.NewGuid.ToString("N") & "@teste"
-        Dim adm = Sql("insert into usuario (email, senha, funcao) values (@p0, 's1', 'Administrador Loja')", "adm" & sufixo)
-        Sql("insert into usuario_estabelecimento values (@p0, @p1)", adm, loja.id_estabelecimento)
-        Dim alheio = Sql("insert into usuario (email, senha, funcao) values (@p0, 's1', 'Administrador Loja')", "alheio" & sufixo)
-        Sql("insert into usuario_estabelecimento values (@p0, @p1)", alheio, outra.id_estabelecimento)
+        Dim adm = Sql("brilatra", "insert into usuario (email, senha, funcao) values (@p0, 's1', 'Administrador Loja'); select last_insert_id()", "adm" & sufixo)
+        Sql("brilatra", "insert into usuario_estabelecimento values (@p0, @p1)", adm, loja.id_estabelecimento)
+        Dim alheio = Sql("brilatra", "insert into usuario (email, senha, funcao) values (@p0, 's1', 'Administrador Loja'); select last_insert_id()", "alheio" & sufixo)
+        Sql("brilatra", "insert into usuario_estabelecimento values (@p0, @p1)", alheio, outra.id_estabelecimento)
 
         For Each caso In {({"adm", "s1", "frmConfiguracao"}),
                           ({"alheio", "s1", "Seu Usuario Não tem permissão para essa ação!"}),
@@ -156,7 +86,7 @@ Public Class StoreTests
         salva.SelecionaEstabelecimento(loja.id_estabelecimento)
         Assert.Equal({"S", "7", "True", "S", "S", idImpressora.ToString},
                      {salva.taltatix, salva.maquino_moventra.ToString, salva.autorizacaopedido.ToString, salva.imprimirComandoEntrega, salva.imprimir2ViaComandoEntrega, salva.idImpressora.ToString})
-        Modulo.GetProperty("estabBrilatra", Flags).SetValue(Nothing, salva)
+        Modulo.GetProperty("estabBrilatra").SetValue(Nothing, salva)
         Using f As New GerenciadorBrilatra.frmConfiguracao
             f.Show()
             Assert.Equal({"S", "7", "S", "/tmp/impressora-b", "3", "40", "S", "N"},
@@ -181,16 +111,16 @@ Public Class StoreTests
             Membro(f, "txtHoraInicio").Text = "08:00"
             Membro(f, "txtHoraFim").Text = "12:30"
             Clique(f, "btnSalvarHorario_Click")
-            Assert.Equal({"Domingo 08:00 12:30", "Quarta 08:00 12:30"}, Linhas(grade, 1, 2, 3))
-            Assert.Equal("S", Sql("select aberturaFechamentoAuto from estabelecimento where id_estabelecimento=@p0", loja.id_estabelecimento))
+            Assert.Equal({"Domingo 08:00 12:30", "Quarta 08:00 12:30"}, Celulas(grade, 1, 2, 3))
+            Assert.Equal("S", Sql("brilatra", "select aberturaFechamentoAuto from estabelecimento where id_estabelecimento=@p0", loja.id_estabelecimento))
 
             grade.ClearSelection()
             grade.Rows(0).Selected = True
             Clique(f, "btnExcluir_Click")
-            Assert.Equal({"Quarta"}, Linhas(grade, 1))
+            Assert.Equal({"Quarta"}, Celulas(grade, 1))
             Assert.Equal("Registros excluidos com sucesso", d.Vistos.Last)
         End Using
-        Assert.Equal(1L, Sql("select count(*) from horario_funcionamento where id_estabelecimento=@p0", loja.id_estabelecimento))
+        Assert.Equal(1L, Sql("brilatra", "select count(*) from horario_funcionamento where id_estabelecimento=@p0", loja.id_estabelecimento))
     End Sub
 
     <Fact>
@@ -201,20 +131,20 @@ Public Class StoreTests
         Loop
         Dim loja = NovaLoja("S", "FECHADO")
         Dim id = loja.id_estabelecimento
-        Dim horario = Sql("insert into horario_funcionamento (id_estabelecimento, dia, horaAbertura, horaFechamento) values (@p0, @p1, '00:00', @p2)",
+        Dim horario = Sql("brilatra", "insert into horario_funcionamento (id_estabelecimento, dia, horaAbertura, horaFechamento) values (@p0, @p1, '00:00', @p2); select last_insert_id()",
                           id, CInt(Now.DayOfWeek), Now.AddMinutes(1).ToString("HH:mm:ss"))
         Using d As New Dialogos(), f As New GerenciadorBrilatra.frmPrincipal
             Dim status = Membro(f, "lblStatusLoja")
             Chamar(f, "verificaStatusLoja")
             Assert.Equal("Loja Aberta", CStr(status.Text))
-            Assert.Equal("S", Sql("select gerenciadorAberto from estabelecimento where id_estabelecimento=@p0 and dataConsultaGerenciador is not null", id))
+            Assert.Equal("S", Sql("brilatra", "select gerenciadorAberto from estabelecimento where id_estabelecimento=@p0 and dataConsultaGerenciador is not null", id))
 
-            Sql("update horario_funcionamento set horaFechamento=@p0 where idHorarioFuncionamento=@p1", Now.AddMinutes(-1).ToString("HH:mm:ss"), horario)
+            Sql("brilatra", "update horario_funcionamento set horaFechamento=@p0 where idHorarioFuncionamento=@p1", Now.AddMinutes(-1).ToString("HH:mm:ss"), horario)
             Chamar(f, "verificaStatusLoja")
             Assert.Equal("Loja Fechada", CStr(status.Text))
 
             ' Without automatic opening, situacao decides.
-            Sql("update estabelecimento set aberturaFechamentoAuto='N', situacao='ABERTO' where id_estabelecimento=@p0", id)
+            Sql("brilatra", "update estabelecimento set aberturaFechamentoAuto='N', situacao='ABERTO' where id_estabelecimento=@p0", id)
             Chamar(f, "verificaStatusLoja")
             Assert.Equal("Loja Aberta", CStr(status.Text))
             Assert.Empty(d.Vistos)
@@ -224,45 +154,45 @@ Public Class StoreTests
     <Fact>
     Public Sub Motivos_IncluidoAlteradoExcluidoPeloFrmMotivo()
         Dim outra = NovaLoja()
-        Sql("insert into motivo (id_estabelecimento, descricao) values (@p0, 'De outra loja')", outra.id_estabelecimento)
+        Sql("brilatra", "insert into motivo (id_estabelecimento, descricao) values (@p0, 'De outra loja')", outra.id_estabelecimento)
         Dim loja = NovaLoja()
         Using d As New Dialogos(), f As New GerenciadorBrilatra.frmMotivo
             f.Show()
             Dim grade As DataGridView = Membro(f, "dgvMotivo")
-            Assert.Empty(Linhas(grade, 1))
+            Assert.Empty(Celulas(grade, 1))
             Membro(f, "txtMotivo").Text = "Sem entregador"
             Clique(f, "btnSalvar_Click")
-            Assert.Equal({"Sem entregador"}, Linhas(grade, 1))
+            Assert.Equal({"Sem entregador"}, Celulas(grade, 1))
 
             grade.CurrentCell = grade.Rows(0).Cells(1)
             Chamar(f, "dgvMotivo_CellClick", grade, New DataGridViewCellEventArgs(1, 0))
             Membro(f, "txtMotivo").Text = "Chuva forte"
             Clique(f, "btnSalvar_Click")
-            Assert.Equal({"Chuva forte"}, Linhas(grade, 1))
+            Assert.Equal({"Chuva forte"}, Celulas(grade, 1))
 
             grade.CurrentCell = grade.Rows(0).Cells(1)
             Chamar(f, "dgvMotivo_CellClick", grade, New DataGridViewCellEventArgs(1, 0))
             Clique(f, "btnExcluir_Click")
-            Assert.Empty(Linhas(grade, 1))
+            Assert.Empty(Celulas(grade, 1))
             Assert.Equal({"Motivo inserido com sucesso", "Motivo atualizado com sucesso", "Motivo excluido com sucesso"}, d.Vistos)
         End Using
-        Assert.Equal(0L, Sql("select count(*) from motivo where id_estabelecimento=@p0", loja.id_estabelecimento))
-        Assert.Equal(1L, Sql("select count(*) from motivo where id_estabelecimento=@p0", outra.id_estabelecimento))
+        Assert.Equal(0L, Sql("brilatra", "select count(*) from motivo where id_estabelecimento=@p0", loja.id_estabelecimento))
+        Assert.Equal(1L, Sql("brilatra", "select count(*) from motivo where id_estabelecimento=@p0", outra.id_estabelecimento))
     End Sub
 
     <Fact>
     Public Sub Reservas_AtrasadasViramPEALista()
         Dim loja = NovaLoja()
-        Dim atrasada = Sql("insert into reservamesa (id_estabelecimento, nomeCliente, dataReserva, qtdPessoas, status) values (@p0, 'Ana', @p1, 4, 'X')", loja.id_estabelecimento, Now.AddHours(-1))
-        Dim futura = Sql("insert into reservamesa (id_estabelecimento, nomeCliente, dataReserva, qtdPessoas, status) values (@p0, 'Bia', @p1, 2, 'A')", loja.id_estabelecimento, Now.AddHours(2))
+        Dim atrasada = Sql("brilatra", "insert into reservamesa (id_estabelecimento, nomeCliente, dataReserva, qtdPessoas, status) values (@p0, 'Ana', @p1, 4, 'X'); select last_insert_id()", loja.id_estabelecimento, Now.AddHours(-1))
+        Dim futura = Sql("brilatra", "insert into reservamesa (id_estabelecimento, nomeCliente, dataReserva, qtdPessoas, status) values (@p0, 'Bia', @p1, 2, 'A'); select last_insert_id()", loja.id_estabelecimento, Now.AddHours(2))
         Using d As New Dialogos(), f As New GerenciadorBrilatra.frmPrincipal
             Clique(f, "PictureBox2_Click")
             Using lista = Application.OpenForms.OfType(Of GerenciadorBrilatra.frmReservaMesa).Single
-                Assert.Equal({$"{atrasada} Ana 4 P", $"{futura} Bia 2 A"}, Linhas(Membro(lista, "dgvReservas"), 0, 1, 4, 5))
+                Assert.Equal({$"{atrasada} Ana 4 P", $"{futura} Bia 2 A"}, Celulas(Membro(lista, "dgvReservas"), 0, 1, 4, 5))
             End Using
             Assert.Empty(d.Vistos)
         End Using
-        Assert.Equal("P", Sql("select status from reservamesa where codigo=@p0", atrasada))
+        Assert.Equal("P", Sql("brilatra", "select status from reservamesa where codigo=@p0", atrasada))
     End Sub
 
     <Fact>
@@ -273,6 +203,6 @@ Public Class StoreTests
             Assert.Equal({"A Loja foi fechada."}, d.Vistos)
             Assert.Equal("Loja Fechada", CStr(Membro(f, "lblStatusLoja").Text))
         End Using
-        Assert.Equal("FECHADO N", Sql("select concat(situacao, ' ', gerenciadorAberto) from estabelecimento where id_estabelecimento=@p0", loja.id_estabelecimento))
+        Assert.Equal("FECHADO N", Sql("brilatra", "select concat(situacao, ' ', gerenciadorAberto) from estabelecimento where id_estabelecimento=@p0", loja.id_estabelecimento))
     End Sub
 End Class

@@ -6,6 +6,8 @@ root=$(cd "$(dirname "$0")/.." && pwd)
 cd "$root"
 dotnet build GerenciadorBrilatra.slnx -nologo -v q
 out=tests/bin/Debug
+# MONO_IOMAP maps the backslashes but not the case, and the start also looks for modelbrilatra.dll.
+ln -sf modelBrilatra.dll "$out/modelbrilatra.dll"
 # Mono leaves System.Management unimplemented: the stand-in lies beside the assemblies for Mono runs.
 [ -f stubs/System.Management/bin/Debug/System.Management.dll ] && cp stubs/System.Management/bin/Debug/System.Management.dll "$out/"
 bash stubs/servers.sh start
