@@ -160,6 +160,21 @@ Public Class OrderTests
     End Sub
 
     <Fact>
+    Public Sub CartaoAbreODetalheComItensESubitens()
+        Dim loja = novaLoja("N")
+        Dim pedido As New modelBrilatra.pedido(loja)
+        pedido.selecionarPedido(novoPedido(loja.id_estabelecimento, novoCliente("Paula Detalhe", "1140003000")))
+        Dim frm = Principal()
+        frm.Show()
+        Assert.Empty(ComDialogos(Sub() Call New GerenciadorBrilatra.ControlPedido(pedido).Pedido_click()))
+        Dim detalhe = frm.MdiChildren.OfType(Of GerenciadorBrilatra.frmConsultaPedido).Single
+        Dim nomes = CType(Membro(detalhe, "dgvItens"), DataGridView).Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(1).Value).ToArray
+        Assert.Equal({"X-BURGUER", "REFRIGERANTE", "REFRIGERANTE", "COMBO FAMILIA", "X-BURGUER", "REFRIGERANTE"}, nomes)
+        Assert.Equal("Paula Detalhe", CType(Membro(detalhe, "lblCliente"), Label).Text)
+        detalhe.Close()
+    End Sub
+
+    <Fact>
     Public Sub AndamentoPassaPelasTresEtapas()
         Dim loja = novaLoja("N")
         Dim cod = novoPedido(loja.id_estabelecimento, novoCliente("Rita Andamento", "1160000000"))
