@@ -36,7 +36,7 @@ CREATE USER IF NOT EXISTS 'brilatra'@'127.0.0.1' IDENTIFIED BY 'brilatra';
 CREATE USER IF NOT EXISTS 'brilatra'@'localhost' IDENTIFIED BY 'brilatra';
 GRANT ALL ON *.* TO 'brilatra'@'127.0.0.1'; GRANT ALL ON *.* TO 'brilatra'@'localhost';
 SQL
-  for f in "$root"/modelBrilatra/brilatra*.sql; do [ -f "$f" ] && sql brilatra < "$f"; done
+  sql brilatra < "$root/modelBrilatra/brilatra.sql"
   [ -f "$here/taltatix.sql" ] && sql taltatix < "$here/taltatix.sql"
   if [ -f "$here/TdsServer/TdsServer.vbproj" ]; then
     dotnet build "$here/TdsServer/TdsServer.vbproj" -c Release -o "$state/tds" > "$state/tds-build.log" 2>&1
