@@ -41,7 +41,12 @@ Friend Module Apoio
     ''' <summary>frmPrincipal's default instance, the one ControlPedido and frmAndamento reach.</summary>
     Friend Function Principal() As GerenciadorBrilatra.frmPrincipal
         Dim forms = Programa.GetType("GerenciadorBrilatra.My.MyProject").GetProperty("Forms", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
-        Return forms.GetType.GetProperty("frmPrincipal").GetValue(forms)
+        Dim frm As GerenciadorBrilatra.frmPrincipal = forms.GetType.GetProperty("frmPrincipal").GetValue(forms)
+        ' The tests run the timers' work themselves; ticking in a later test's message loop it
+        ' would act on that test's store.
+        Membro(frm, "TimerImportarPedido").Enabled = False
+        Membro(frm, "TimerMovimento").Enabled = False
+        Return frm
     End Function
 
     Friend Function Chamar(alvo As Object, metodo As String, ParamArray args() As Object) As Object

@@ -125,8 +125,12 @@ Public Class OrderTests
         Dim frm = Principal()
 
         Importar(frm)
+        frm.adicionaComponentePedido()
 
         Assert.Equal("S", status(cod))
+        Assert.Contains(cod, CType(Membro(frm, "FlpanelPedidos"), FlowLayoutPanel).Controls.Cast(Of GerenciadorBrilatra.ControlPedido).Select(Function(c) c.CPCodPedido))
+        ' The balloon goes before the display does, or the icon's finalizer fails at the end of the run.
+        Membro(frm, "NotifyIcon1").Visible = False
         Dim texto = Text.Encoding.GetEncoding(850).GetString(File.ReadAllBytes(ticket))
         File.Delete(ticket)
         For Each parte In {"PEDIDO: " & cod, "Cliente: Ana Impressa", "End: RUA DAS FLORES, 10", "Bairro: CENTRO", "Fone Contato: 11999990000",

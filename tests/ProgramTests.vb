@@ -139,8 +139,8 @@ Public Class ProgramTests
     <Fact>
     Public Sub AvisoPorEmailSoParaLojaQuePede()
         Dim smtp As New ServidorSmtp
+        Dim frm As New GerenciadorBrilatra.frmPrincipal
         Try
-            Dim frm As New GerenciadorBrilatra.frmPrincipal
             Dim semAviso = novaLoja("N", "N")
             Dim codSem = novoPedido(semAviso, "sem.aviso@example.com")
             usarLoja(semAviso)
@@ -163,6 +163,7 @@ Public Class ProgramTests
             Assert.Contains("Subject: Recebemos o seu pedido", sessao)
         Finally
             smtp.Parar()
+            frm.Dispose()
         End Try
     End Sub
 End Class

@@ -196,11 +196,15 @@ Public Class StoreTests
     End Sub
 
     <Fact>
-    Public Sub FinalizarMovimento_FechaALoja()
+    Public Sub Bandeja_AbreMotivosNaoFechaAJanelaEFechaALoja()
         Dim loja = NovaLoja("N", "ABERTO")
         Using d As New Dialogos(), f As New GerenciadorBrilatra.frmPrincipal
+            f.Show()
+            CType(Membro(f, "MotivosToolStripMenuItem"), ToolStripMenuItem).PerformClick()
+            f.Close()
+            Assert.False(f.IsDisposed)
             Chamar(f, "finalizarMovimento")
-            Assert.Equal({"A Loja foi fechada."}, d.Vistos)
+            Assert.Equal({"frmMotivo", "A Loja foi fechada."}, d.Vistos)
             Assert.Equal("Loja Fechada", CStr(Membro(f, "lblStatusLoja").Text))
         End Using
         Assert.Equal("FECHADO N", Sql("brilatra", "select concat(situacao, ' ', gerenciadorAberto) from estabelecimento where id_estabelecimento=@p0", loja.id_estabelecimento))
