@@ -16,7 +16,7 @@ Module dados
         Try
             If conSql.Trim.Length = 0 Then
                 If File.Exists(UDLfile) Then
-                    texcon = New StreamReader(UDLfile).ReadToEnd()
+                    texcon = File.ReadAllText(UDLfile)
                     ' 16 is the length of "Initial Catalog=". The catalog name runs from there to
                     ' the next ";".
                     DBName = Mid(texcon, InStr(texcon, "Initial Catalog=") + 16, (InStr(InStr(texcon, "Initial Catalog=") + 16, texcon, ";")) - (InStr(texcon, "Initial Catalog=") + 16))
@@ -29,7 +29,7 @@ Module dados
                     If instName.Trim = "" Then
                         Throw New Exception("Nome do servidor ou IP não Informado")
                     End If
-                    conSql = "server=" & instName & "; user id=sa; password=<DB_PASSWORD>; database=" & DBName
+                    conSql = "server=" & instName & "; user id=" & Configuration.ConfigurationManager.AppSettings("sqlUsuario") & "; password=" & Configuration.ConfigurationManager.AppSettings("sqlSenha") & "; database=" & DBName
                     Return conSql
                 Else
                     Throw New Exception("Arquivo taltatix.udl não encontrado.")

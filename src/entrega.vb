@@ -582,7 +582,7 @@ Public Class entrega
             '[Cabeçalho entrega]
             Me.codPedidoBrilatra = pedidoPdk.codpedido
             Me.codClienteBrilatra = pedidoPdk.cliente.idcliente
-            Me.id_estabelecimentoBrilatra = pedidoPdk.codpedido
+            Me.id_estabelecimentoBrilatra = pedidoPdk.estabelecimento.id_estabelecimento
             Me.subtotal = pedidoPdk.subtotal
             Me.total = pedidoPdk.total
             Me.datac = pedidoPdk.data
@@ -690,7 +690,7 @@ Public Class entrega
                 'PASSAR OS ATRIBUTOS
                 entrega.codPedidoBrilatra = pedidoPDK.codpedido
                 entrega.codClienteBrilatra = pedidoPDK.cliente.idcliente
-                entrega.id_estabelecimentoBrilatra = pedidoPDK.codpedido
+                entrega.id_estabelecimentoBrilatra = pedidoPDK.estabelecimento.id_estabelecimento
                 entrega.subtotal = pedidoPDK.subtotal
                 entrega.total = pedidoPDK.total
                 entrega.datac = pedidoPDK.data
@@ -855,7 +855,7 @@ Public Class entrega
                             item_entrega.id_entrega = Me.identrega
                             item_entrega.numero = Me.numero
                             If Not IsNothing(item_entrega.itens) AndAlso item_entrega.itens.Count > 0 Then
-                                Dim sumValorReal As Decimal
+                                Dim sumValorReal As Decimal = 0
                                 ' Children are checked before the parent is written. If their
                                 ' valorReal adds up to more than zero, the parent is stored with
                                 ' zero valorReal, valobs and valor, so the combo price sits on the
@@ -924,7 +924,7 @@ Public Class entrega
                     Return False
                 End If
             Catch ex As Exception
-                cmd.Transaction.Rollback()
+                If Not IsNothing(cmd.Transaction) Then cmd.Transaction.Rollback()
                 Call insereLog(ex.Message)
                 Throw New Exception("Erro ao inserir entrega. Detalhes: " & ex.Message)
             Finally
@@ -960,9 +960,9 @@ Public Class entrega
                 ' call for that reason, since the name comes from it.
                 .Add("@nomcliente", SqlDbType.VarChar).Value = Me.cli.nome
                 .Add("@datac", SqlDbType.DateTime).Value = Me.datac
-                ' The stored delivery date is the moment of this update. Me.dataEntrega is not
-                ' written by this statement.
-                .Add("@dataentrega", SqlDbType.DateTime).Value = Now
+                ' The single import sets Me.dataEntrega to the import moment; the list import keeps
+                ' the platform's scheduled date when one is given.
+                .Add("@dataentrega", SqlDbType.DateTime).Value = Me.dataEntrega
                 .Add("@subtotal", SqlDbType.Decimal).Value = Me.subtotal
                 .Add("@total", SqlDbType.Decimal).Value = Me.total
                 .Add("@desconto", SqlDbType.Decimal).Value = Me.desconto

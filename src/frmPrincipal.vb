@@ -11,7 +11,7 @@ Public Class frmPrincipal
     Dim threadAdicionaComponente As Threading.Thread
     ''' <summary>
     ''' Filled by pedidoImportacao on the worker thread and drained by adicionaComponentePedido on
-    ''' the UI thread at each import tick.
+    ''' the UI thread at each import tick, both under SyncLock on the list.
     ''' </summary>
     Dim listPedidioAdicionar As New List(Of modelBrilatra.pedido)
     Dim listPedidoAceitar As New List(Of modelBrilatra.pedido)
@@ -76,7 +76,9 @@ Public Class frmPrincipal
 
 
                     If entrega.importarListaPedidosPDK(listPedido) Then
-                        listPedidioAdicionar.AddRange(listPedido)
+                        SyncLock listPedidioAdicionar
+                            listPedidioAdicionar.AddRange(listPedido)
+                        End SyncLock
                     Else
                         Throw New Exception("O gerenciador não conseguiu realizar a importação do pedido")
                     End If
@@ -114,7 +116,9 @@ Public Class frmPrincipal
                                 imprimirComandoEntrega(pedido, True)
                             End If
 
-                            listPedidioAdicionar.Add(pedido)
+                            SyncLock listPedidioAdicionar
+                                listPedidioAdicionar.Add(pedido)
+                            End SyncLock
                         Else
                             Throw New Exception("O gerenciador nao conseguiu atualizar o pedido")
                         End If
@@ -129,7 +133,8 @@ Public Class frmPrincipal
         Finally
             ' Cleared in Finally so a failed import does not block every later tick.
             executandoImportacao = False
-            threadEnvioPedido.Abort()
+            ' The worker ends itself: by now threadEnvioPedido may hold the thread of the next tick.
+            Threading.Thread.CurrentThread.Abort()
         End Try
 
 
@@ -140,29 +145,31 @@ Public Class frmPrincipal
     Public Sub adicionaComponentePedido()
         ' Finished orders are collected here and removed after the loop, because removing from
         ' listPedidioAdicionar while For Each walks it would throw InvalidOperationException.
-        Dim listPedidosAdicionados As New List(Of modelBrilatra.pedido)
-        For Each pedido In listPedidioAdicionar
+        SyncLock listPedidioAdicionar
+            Dim listPedidosAdicionados As New List(Of modelBrilatra.pedido)
+            For Each pedido In listPedidioAdicionar
 
-            Dim component As New ControlPedido(pedido)
-            FlpanelPedidos.Controls.Add(component)
-            FlpanelPedidos.ScrollControlIntoView(component)
-            ' Counts every control in the panel, so the total includes orders listed by the last
-            ' search.
-            lblTotalPedidos.Text = "PEDIDOS: " & FlpanelPedidos.Controls.Count
-            listPedidosAdicionados.Add(pedido)
-        Next
+                Dim component As New ControlPedido(pedido)
+                FlpanelPedidos.Controls.Add(component)
+                FlpanelPedidos.ScrollControlIntoView(component)
+                ' Counts every control in the panel, so the total includes orders listed by the last
+                ' search.
+                lblTotalPedidos.Text = "PEDIDOS: " & FlpanelPedidos.Controls.Count
+                listPedidosAdicionados.Add(pedido)
+            Next
 
-        'Removendo itens da fila
-        For Each pdv In listPedidosAdicionados
-            listPedidioAdicionar.Remove(pdv)
-            ' One balloon per added order. The 600000 ms argument asks for ten minutes, but
-            ' Windows decides how long it stays.
-            SetBalloonTip()
+            'Removendo itens da fila
+            For Each pdv In listPedidosAdicionados
+                listPedidioAdicionar.Remove(pdv)
+                ' One balloon per added order. The 600000 ms argument asks for ten minutes, but
+                ' Windows decides how long it stays.
+                SetBalloonTip()
 
-            NotifyIcon1.Visible = True
+                NotifyIcon1.Visible = True
 
-            NotifyIcon1.ShowBalloonTip(600000)
-        Next
+                NotifyIcon1.ShowBalloonTip(600000)
+            Next
+        End SyncLock
 
     End Sub
     Private Sub enviarEmailNotificaoCliente(pedido As modelBrilatra.pedido)
@@ -717,6 +724,10 @@ Public Class frmPrincipal
                         ' Loads the store and updates its status before the machine check.
                         ' selecionaEstabelecimento may end the app on a CNPJ mismatch.
                         verificaStatusLoja()
+                        ' verificaStatusLoja turns the timers on; they wait for the machine check
+                        ' below and start again once every check has passed.
+                        Me.TimerMovimento.Enabled = False
+                        Me.TimerImportarPedido.Enabled = False
                         Dim macGerenciador As String = ""
                         macGerenciador = RetornaMAC()
                         '' Selecionar Mac Gerenciador
@@ -994,6 +1005,9 @@ Public Class frmPrincipal
                         If estabBrilatra.id_estabelecimento > 0 Then
                             Exit Do
                         End If
+                        ' selecionaEstabelecimento logs its own errors, so a store still missing
+                        ' counts as a failed attempt here.
+                        tentativas += 1
 
                     Catch ex As Exception
                         Threading.Thread.Sleep(5000)
@@ -1085,6 +1099,9 @@ Public Class frmPrincipal
                     ' Clearing the panel also drops orders added from the import queue, so the
                     ' list and its totals reflect only this search.
                     If FlpanelPedidos.Controls.Count > 0 Then
+                        For Each controle In FlpanelPedidos.Controls.OfType(Of ControlPedido).ToList
+                            controle.Dispose()
+                        Next
                         FlpanelPedidos.Controls.Clear()
                     End If
 
@@ -1195,7 +1212,7 @@ Public Class frmPrincipal
             Dim frmAndamento1 As New frmAndamento(pedido)
             frmAndamento1.Visible = False
             If ativaFormInstanciado("frmAndamento") Then
-                frmAndamento1.Close()
+                Me.MdiChildren.OfType(Of frmAndamento).First().Close()
             End If
             If ativaFormInstanciado("frmAndamento") = False Then
                 With frmAndamento1

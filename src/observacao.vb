@@ -34,7 +34,7 @@ Public Class observacao
                 dr.Read()
                 Me.codigo = funcoes.mCstr(dr("codigo"))
                 Me.descricao = dr("descricao").ToString
-                Me.valor = funcoes.mCdec(dr("valor").ToString)
+                Me.valor = funcoes.mCdec(dr("valor"))
                 Me.QtdeVinculoAoProduto = funcoes.mCdec(dr("QtdeVinculoAoProduto"))
                 Me.produtoEstoque = funcoes.mCint(dr("produtoEstoque"))
                 Me.nivel = funcoes.mCint(dr("nivel"))

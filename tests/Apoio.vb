@@ -59,7 +59,7 @@ Friend Module Apoio
         Return If(p IsNot Nothing, p.GetValue(alvo), alvo.GetType.GetField(nome, Todos).GetValue(alvo))
     End Function
 
-    ''' <summary>TALTATIX.UDL beside the exe; GetConSQL leaves its reader open, so a file already right stays as it is.</summary>
+    ''' <summary>TALTATIX.UDL beside the exe; a file already right stays as it is.</summary>
     Friend Sub EscreverUdl()
         Dim udl = Path.Combine(Path.GetDirectoryName(Programa.Location), "TALTATIX.UDL")
         Dim texto = "[oledb]" & vbCrLf & "Provider=SQLOLEDB.1;Initial Catalog=taltatix;Data Source=127.0.0.1" & vbCrLf
@@ -83,6 +83,8 @@ Friend Module Apoio
     Friend Class Dialogos
         Implements IDisposable
         Public ReadOnly Vistos As New List(Of String)
+        ''' <summary>Answers a window itself where it returns True; the others are closed.</summary>
+        Public Responder As Func(Of Form, Boolean)
         Private ReadOnly abortarEm() As String
         Private timer As Timer
 
@@ -102,6 +104,7 @@ Friend Module Apoio
                 Dim campo = f.GetType.GetField("msgbox_text", Todos)
                 Dim texto As String = If(campo Is Nothing, f.GetType.Name, CStr(campo.GetValue(f)))
                 Vistos.Add(texto)
+                If Responder IsNot Nothing AndAlso Responder(f) Then Continue For
                 f.Close()
                 If abortarEm.Any(Function(a) texto.StartsWith(a)) Then
                     ' An exception thrown from a tick leaves that timer stuck; a new one takes over.

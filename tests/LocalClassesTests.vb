@@ -139,6 +139,12 @@ Public Class LocalClassesTests
         Assert.Equal({CInt(dep)}, o.deptos.Select(Function(d) d.codigo).ToArray())
         Assert.Equal({base + 2}, o.getObsProduto().Select(Function(p) p.CODIGO).ToArray())
         Assert.False(New GerenciadorBrilatra.observacao().selecionar(base + 9))
+        ' A null valor reads as 0.
+        Sql("taltatix", "insert into observac (codigo, descricao, valor) values (@p0 + 3, 'SEM VALOR TDS', null)", base)
+        limpeza.Add("delete from observac where codigo = @p0 + 3")
+        Dim semValor As New GerenciadorBrilatra.observacao
+        Assert.True(semValor.selecionar(base + 3))
+        Assert.Equal(0D, semValor.valor)
 
         ' The list reads a null nivel as 0.
         Dim item = New GerenciadorBrilatra.observacao().selecionar().Single(Function(x) x.codigo = base + 1)

@@ -72,6 +72,7 @@ Public Class OrderTests
         Dim cli = novoCliente("Maria Importada", "1133334444")
         Dim cod1 = novoPedido(loja.id_estabelecimento, cli)
         Dim cod2 = novoPedido(loja.id_estabelecimento, cli)
+        Sql("brilatra", "update pedido set dataEntrega='2026-12-24 19:30:00' where codpedido=@p0", cod2)
 
         Dim lista = pendentes(loja)
         Assert.Equal({cod1, cod2}, lista.Select(Function(p) p.codpedido).ToArray)
@@ -87,6 +88,9 @@ Public Class OrderTests
         Assert.Equal("S", e("pedidoFinalizado"))
         ' The same platform customer is linked once to one point-of-sale customer.
         Assert.Equal(e("cliente"), ent.Rows(1)("cliente"))
+        ' The platform's scheduled delivery date is kept; without one the import moment stands.
+        Assert.Equal(New Date(2026, 12, 24, 19, 30, 0), CDate(ent.Rows(1)("dataentrega")))
+        Assert.InRange(CDate(e("dataentrega")), Now.AddMinutes(-5), Now.AddMinutes(5))
         Assert.Equal(1L, Sql("taltatix", "select count(*) from clientes where codigo=@p0 and nome='Maria Importada'", e("cliente")))
 
         Dim mov = Linhas("taltatix", "select * from moventra where id_entrega=@p0 order by idmoventra", e("identrega"))
@@ -196,6 +200,19 @@ Public Class OrderTests
         Assert.True(salvo.producao And salvo.entrega And salvo.concluido)
         Assert.InRange(salvo.dataProducao, Now.AddMinutes(-5), salvo.dataEntrega)
         Assert.InRange(salvo.dataConcluido, salvo.dataEntrega, Now.AddMinutes(5))
+
+        ' Progress asked for another order replaces the window already open.
+        Dim outro As New modelBrilatra.pedido(Nothing)
+        outro.selecionarPedido(novoPedido(loja.id_estabelecimento, novoCliente("Rui Andamento", "1160000001")))
+        Dim frm = Principal()
+        frm.Show()
+        Assert.Empty(ComDialogos(Sub()
+                                     frm.frmConsultaAndamentoPedido(p)
+                                     frm.frmConsultaAndamentoPedido(outro)
+                                 End Sub))
+        Dim aberto = frm.MdiChildren.OfType(Of GerenciadorBrilatra.frmAndamento).Single
+        Assert.Same(outro, Membro(aberto, "_pedido"))
+        aberto.Close()
     End Sub
 
     <Fact>

@@ -4,6 +4,8 @@
 ''' </summary>
 Public Class StartTests
     Private Const CNPJ = "12.345.678/0001-95"
+    ''' <summary>Where set, answers the start's message boxes itself, with the main window at hand.</summary>
+    Private Shared responder As Func(Of GerenciadorBrilatra.frmPrincipal, Form, Boolean)
 
     ''' <summary>Runs Form1_Load on a new main window with this config file, closing its messages.</summary>
     Private Shared Function Iniciar(config As String, ParamArray abortarEm() As String) As (frm As GerenciadorBrilatra.frmPrincipal, vistos As List(Of String))
@@ -13,7 +15,7 @@ Public Class StartTests
         EscreverUdl()
         Dim frm As New GerenciadorBrilatra.frmPrincipal
         Try
-            Using d As New Dialogos(abortarEm)
+            Using d As New Dialogos(abortarEm) With {.Responder = If(responder Is Nothing, Nothing, Function(f) responder(frm, f))}
                 Chamar(frm, "Form1_Load", frm, EventArgs.Empty)
                 CType(Membro(frm, "TimerMovimento"), Timer).Enabled = False
                 CType(Membro(frm, "TimerImportarPedido"), Timer).Enabled = False
@@ -49,6 +51,25 @@ Public Class StartTests
         Assert.Contains(CStr(Sql("brilatra", "select macGerenciador from estabelecimento where id_estabelecimento=@p0", id)), macs)
         Assert.Equal(Net.Dns.GetHostName, Sql("brilatra", "select nomeMaqGerenciador from estabelecimento where id_estabelecimento=@p0", id))
         inicio.frm.Dispose()
+
+        ' Bound to another machine: the timers wait while the operator is asked, and OK makes this one the store's.
+        Sql("brilatra", "update estabelecimento set macGerenciador='00:11:22:33:44:55' where id_estabelecimento=@p0", id)
+        Dim timersNaPergunta As New List(Of Boolean)
+        responder = Function(frm, f)
+                        If Not f.Text.StartsWith("ABERTO EM OUTRA") Then Return False
+                        timersNaPergunta.Add(Membro(frm, "TimerImportarPedido").Enabled Or Membro(frm, "TimerMovimento").Enabled)
+                        f.DialogResult = DialogResult.OK
+                        Return True
+                    End Function
+        Try
+            Dim outra = Iniciar("id_estabelecimento=" & id & vbCrLf & "CNPJ=12345678000195" & vbCrLf & "INICIARAUTO=1" & vbCrLf)
+            Assert.Equal({False}, timersNaPergunta)
+            Assert.Contains("Máquina Padrão Alterada!", outra.vistos)
+            Assert.Contains(CStr(Sql("brilatra", "select macGerenciador from estabelecimento where id_estabelecimento=@p0", id)), macs)
+            outra.frm.Dispose()
+        Finally
+            responder = Nothing
+        End Try
     End Sub
 
     <Fact>

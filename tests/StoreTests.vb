@@ -149,6 +149,21 @@ Public Class StoreTests
             Assert.Equal("Loja Aberta", CStr(status.Text))
             Assert.Empty(d.Vistos)
         End Using
+
+        ' Started with the platform out of reach, the store stays unknown: two rounds of attempts,
+        ' then the message that comes before End.
+        Dim cnBrilatra = modelBrilatra.conexao.cnmySQL
+        Modulo.GetProperty("estabBrilatra").SetValue(Nothing, New modelBrilatra.Estabelecimento)
+        modelBrilatra.conexao.cnmySQL = "server=127.0.0.1;port=1;user id=brilatra;password=brilatra;database=brilatra"
+        Try
+            Using d As New Dialogos("Não foi possível obter dados do estabelecimento"), f As New GerenciadorBrilatra.frmPrincipal
+                Chamar(f, "verificaStatusLoja")
+                Assert.Equal({"Não foi possível obter dados do estabelecimento. Favor reabrir o Gerenciador."}, d.Vistos)
+                Membro(f, "TimerMovimento").Enabled = False
+            End Using
+        Finally
+            modelBrilatra.conexao.cnmySQL = cnBrilatra
+        End Try
     End Sub
 
     <Fact>
