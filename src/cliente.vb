@@ -149,7 +149,7 @@ Public Class cliente
         Catch ex As Exception
             Throw New Exception("Erro ao inserir cliente. Detalhes: " & ex.Message)
         Finally
-            cmd.Connection.Close()
+            If Not IsNothing(cmd.Connection) Then cmd.Connection.Close()
         End Try
     End Function
 
@@ -203,7 +203,7 @@ Public Class cliente
                     Catch ex As Exception
                         Throw New Exception("Erro ao realizar consulta cliente taltatix. Detalhes: " & ex.Message)
                     Finally
-                        cmd.Connection.Close()
+                        If Not IsNothing(cmd.Connection) Then cmd.Connection.Close()
                     End Try
                 Else
                     If Me.inserir Then
@@ -248,7 +248,7 @@ Public Class cliente
         Catch ex As Exception
             Throw New Exception("Erro ao atualizar cliente taltatix. Detalhes: " & ex.Message)
         Finally
-            cmd.Connection.Close()
+            If Not IsNothing(cmd.Connection) Then cmd.Connection.Close()
         End Try
     End Function
 End Class

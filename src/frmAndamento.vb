@@ -44,8 +44,8 @@ Public Class frmAndamento
     Private Sub btProxAndamento_Click(sender As Object, e As EventArgs) Handles btProxAndamento.Click
 
         If (Not _pedido.concluido) Then
-            ' This stays "RECEBIDO" if AlteraStatus returns False or sets no stage flag, and that
-            ' text is still written to the list.
+            ' This stays "RECEBIDO" if AlteraStatus sets no stage flag. When it returns False the
+            ' list keeps the stage it shows.
             Dim status As String = "RECEBIDO"
             If (_pedido.AlteraStatus(_pedido)) Then
                 Me.Label5.Text = _pedido.data.ToString()
@@ -90,6 +90,8 @@ Public Class frmAndamento
 
                     status = "EM PRODUÇÃO"
                 End If
+            Else
+                status = frmPrincipal.FlpanelPedidos.Controls.Find("lblStatus" & _pedido.codpedido, True).First().Text
             End If
             ' Find searches nested controls by name, and First throws if no control exists for
             ' this codpedido.

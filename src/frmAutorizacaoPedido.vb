@@ -155,6 +155,8 @@ Public Class frmAutorizacaoPedido
                 MsgBox("NAO FOI POSSIVEL ACEITAR O PEDIDO, O PEDIDO ESTÁ EXPIRADO.", vbCritical)
             End If
         Catch ex As Exception
+            ' Not saved: the order is still pending, so the window stays open.
+            _pedido.autorizacaoLoja = ""
             MsgBox("Erro ao aceitar Pedido. Detalhes: " & ex.Message, vbCritical)
             moduloGerenciador.insereLog("Erro ao aceitar Pedido. Detalhes: " & ex.Message)
         End Try
@@ -167,24 +169,27 @@ Public Class frmAutorizacaoPedido
             My.Computer.Audio.Stop()
             Dim msg As MsgBoxResult = MsgBox("Tem certeza que deseja rejeitar este pedido", vbYesNo)
             If msg = MsgBoxResult.Yes Then
-                Dim frmMotivo As New frmRejeicao
-                frmMotivo.ShowDialog(Me)
-                ' A blank or cancelled reason leaves autorizacaoLoja empty, so the order stays
-                ' pending and the form cannot close.
-                If frmMotivo.strMotivo.Trim.Length > 0 Then
-                    _pedido.msgAutorizacao_rejeicao = frmMotivo.strMotivo.Trim
-                    _pedido.autorizacaoLoja = "N"
-                    If _pedido.atualizarPedido() Then
-                        Me.Close()
-                    Else
-                        Throw New Exception("Erro ao rejeitar pedido a operação não foi realizada")
-                    End If
+                Using frmMotivo As New frmRejeicao
+                    frmMotivo.ShowDialog(Me)
+                    ' A blank or cancelled reason leaves autorizacaoLoja empty, so the order stays
+                    ' pending and the form cannot close.
+                    If frmMotivo.strMotivo.Trim.Length > 0 Then
+                        _pedido.msgAutorizacao_rejeicao = frmMotivo.strMotivo.Trim
+                        _pedido.autorizacaoLoja = "N"
+                        If _pedido.atualizarPedido() Then
+                            Me.Close()
+                        Else
+                            Throw New Exception("Erro ao rejeitar pedido a operação não foi realizada")
+                        End If
 
-                Else
-                    MsgBox("Motivo não informado, operação cancelada", vbExclamation)
-                End If
+                    Else
+                        MsgBox("Motivo não informado, operação cancelada", vbExclamation)
+                    End If
+                End Using
             End If
         Catch ex As Exception
+            ' Not saved: the order is still pending, so the window stays open.
+            _pedido.autorizacaoLoja = ""
             MsgBox("Erro ao rejeitar pedido. Detalhes: " & ex.Message, vbCritical)
             moduloGerenciador.insereLog("Erro ao rejeitar pedido. Detalhes: " & ex.Message)
         End Try

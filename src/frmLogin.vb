@@ -71,8 +71,8 @@ Public Class frmLogin
 
 
         Catch ex As Exception
-            ' Any exception, including a database failure, is shown as invalid credentials.
-            MsgBox("Email ou Senha Invalidos! Tente Novamente!")
+            MsgBox("Erro ao realizar login. Detalhes: " & ex.Message)
+            moduloGerenciador.insereLog("Erro ao realizar login. Detalhes: " & ex.Message)
             ConfirmarUsuarioBT.Enabled = True
             ConfirmarUsuarioBT.Text = "CONFIRMAR"
 
