@@ -1,6 +1,5 @@
 Imports System.Data.SqlClient
 Imports System.IO
-Imports Types
 Imports utilitarios.gerenciadorImpressao
 
 Public Class frmPrincipal
@@ -13,7 +12,7 @@ Public Class frmPrincipal
     ''' Filled by pedidoImportacao on the worker thread and drained by adicionaComponentePedido on
     ''' the UI thread at each import tick, both under SyncLock on the list.
     ''' </summary>
-    Dim listPedidioAdicionar As New List(Of modelBrilatra.pedido)
+    Dim listPedidoAdicionar As New List(Of modelBrilatra.pedido)
     Dim listPedidoAceitar As New List(Of modelBrilatra.pedido)
 
     ''' <summary>
@@ -76,8 +75,8 @@ Public Class frmPrincipal
 
 
                     If entrega.importarListaPedidosPDK(listPedido) Then
-                        SyncLock listPedidioAdicionar
-                            listPedidioAdicionar.AddRange(listPedido)
+                        SyncLock listPedidoAdicionar
+                            listPedidoAdicionar.AddRange(listPedido)
                         End SyncLock
                     Else
                         Throw New Exception("O gerenciador não conseguiu realizar a importação do pedido")
@@ -116,8 +115,8 @@ Public Class frmPrincipal
                                 imprimirComandoEntrega(pedido, True)
                             End If
 
-                            SyncLock listPedidioAdicionar
-                                listPedidioAdicionar.Add(pedido)
+                            SyncLock listPedidoAdicionar
+                                listPedidoAdicionar.Add(pedido)
                             End SyncLock
                         Else
                             Throw New Exception("O gerenciador nao conseguiu atualizar o pedido")
@@ -125,7 +124,7 @@ Public Class frmPrincipal
                     Next
 
                 End If
-                If estabBrilatra.enviaremailnotificacaocliente = "S" Then listPedido.ForEach(AddressOf enviarEmailNotificaoCliente)
+                If estabBrilatra.enviaremailnotificacaocliente = "S" Then listPedido.ForEach(AddressOf enviarEmailNotificacaoCliente)
 
             End If
         Catch ex As Exception
@@ -144,10 +143,10 @@ Public Class frmPrincipal
     ''' </summary>
     Public Sub adicionaComponentePedido()
         ' Finished orders are collected here and removed after the loop, because removing from
-        ' listPedidioAdicionar while For Each walks it would throw InvalidOperationException.
-        SyncLock listPedidioAdicionar
+        ' listPedidoAdicionar while For Each walks it would throw InvalidOperationException.
+        SyncLock listPedidoAdicionar
             Dim listPedidosAdicionados As New List(Of modelBrilatra.pedido)
-            For Each pedido In listPedidioAdicionar
+            For Each pedido In listPedidoAdicionar
 
                 Dim component As New ControlPedido(pedido)
                 FlpanelPedidos.Controls.Add(component)
@@ -159,8 +158,8 @@ Public Class frmPrincipal
             Next
 
             'Removendo itens da fila
-            For Each pdv In listPedidosAdicionados
-                listPedidioAdicionar.Remove(pdv)
+            For Each adicionado In listPedidosAdicionados
+                listPedidoAdicionar.Remove(adicionado)
                 ' One balloon per added order. The 600000 ms argument asks for ten minutes, but
                 ' Windows decides how long it stays.
                 SetBalloonTip()
@@ -172,7 +171,7 @@ Public Class frmPrincipal
         End SyncLock
 
     End Sub
-    Private Sub enviarEmailNotificaoCliente(pedido As modelBrilatra.pedido)
+    Private Sub enviarEmailNotificacaoCliente(pedido As modelBrilatra.pedido)
         Dim mail As New System.Net.Mail.MailMessage
         Dim smtp As New System.Net.Mail.SmtpClient
 
@@ -305,7 +304,7 @@ Public Class frmPrincipal
                 imp.Tabulacao("VALOR", 8, 255, 0, 0, 0), 9, False, False, False, False, False, False)
 
 
-                    For Each pdv In pedido.itens
+                    For Each item In pedido.itens
                         ' Passed to Tabulacao for the name column; a separate line is printed only
                         ' when it comes back non-empty.
                         Dim sbadicionais As String = ""
@@ -314,26 +313,26 @@ Public Class frmPrincipal
                             ' IIf evaluates both branches. The product's CODIGO_PDV is used when
                             ' it is above zero, else the item's own codigo; CODIGO_PDV 0 and
                             ' codigo 15 print "15 - " plus the name.
-                            imp.imprimirLinha(imp.Tabulacao(IIf(pdv.produto.CODIGO_PDV > 0, pdv.produto.CODIGO_PDV.ToString, pdv.codigo.ToString) & " - " & pdv.produto.NOME, 25, 0, 0, 0, 0, sbadicionais) &
-                                  imp.Tabulacao(pdv.qtd, 8, 185, 0, 0, 0) &
-                                  imp.Tabulacao(FormatNumber(pdv.valor, 2), 7, 225, 0, 0, 0) &
-                                   imp.Tabulacao(FormatNumber(pdv.total, 2), 8, 255, 0, 0, 0), 9, False, False, False, False, False, False)
+                            imp.imprimirLinha(imp.Tabulacao(IIf(item.produto.CODIGO_PDV > 0, item.produto.CODIGO_PDV.ToString, item.codigo.ToString) & " - " & item.produto.NOME, 25, 0, 0, 0, 0, sbadicionais) &
+                                  imp.Tabulacao(item.qtd, 8, 185, 0, 0, 0) &
+                                  imp.Tabulacao(FormatNumber(item.valor, 2), 7, 225, 0, 0, 0) &
+                                   imp.Tabulacao(FormatNumber(item.total, 2), 8, 255, 0, 0, 0), 9, False, False, False, False, False, False)
                         Else
-                            imp.imprimirLinha(imp.Tabulacao(pdv.produto.NOME, 25, 0, 0, 0, 0, sbadicionais) &
-                                 imp.Tabulacao(pdv.qtd, 8, 185, 0, 0, 0) &
-                                 imp.Tabulacao(FormatNumber(pdv.valor, 2), 7, 225, 0, 0, 0) &
-                                  imp.Tabulacao(FormatNumber(pdv.total, 2), 8, 255, 0, 0, 0), 9, False, False, False, False, False, False)
+                            imp.imprimirLinha(imp.Tabulacao(item.produto.NOME, 25, 0, 0, 0, 0, sbadicionais) &
+                                 imp.Tabulacao(item.qtd, 8, 185, 0, 0, 0) &
+                                 imp.Tabulacao(FormatNumber(item.valor, 2), 7, 225, 0, 0, 0) &
+                                  imp.Tabulacao(FormatNumber(item.total, 2), 8, 255, 0, 0, 0), 9, False, False, False, False, False, False)
                         End If
                         If sbadicionais.Length > 0 Then
                             imp.imprimirLinha(sbadicionais, 9, False, False, False, False, False, False)
                         End If
                         sbadicionais = ""
-                        If pdv.strAdicionais.Trim.Length > 0 Then
+                        If item.strAdicionais.Trim.Length > 0 Then
 
                             imp.imprimirLinha(" Adicionais: ", 8, False, False, False, False, False, False)
                             ' Add-ons come as one slash-separated string, one printed line each:
                             ' "BACON/CHEDDAR" gives two lines.
-                            Dim itadd() As String = pdv.strAdicionais.Split("/")
+                            Dim itadd() As String = item.strAdicionais.Split("/")
                             For Each sadd As String In itadd
                                 imp.imprimirLinha(sadd, 8, False, False, False, False, False, False)
                             Next
@@ -345,29 +344,29 @@ Public Class frmPrincipal
                         ' forms first so no stray backslash remains: "sem sal\vem buscar" prints
                         ' as "SEM SAL". The note is uppercased and written back to the item
                         ' itself.
-                        pdv.obs = pdv.obs.ToUpper.Replace("VEM BUSCAR\", "").Replace("\VEM BUSCAR", "").Replace("VEM BUSCAR", "")
-                        If pdv.obs.Trim.Length > 0 Then
+                        item.obs = item.obs.ToUpper.Replace("VEM BUSCAR\", "").Replace("\VEM BUSCAR", "").Replace("VEM BUSCAR", "")
+                        If item.obs.Trim.Length > 0 Then
 
-                            imp.imprimirLinha(" Obs: " & pdv.obs, 8, False, False, False, False, False, False)
+                            imp.imprimirLinha(" Obs: " & item.obs, 8, False, False, False, False, False, False)
 
                         End If
 
 
-                        If Not IsNothing(pdv.itens) Then
-                            If pdv.itens.Count > 0 Then ' MOSTRAR ITENS DO PRODUTO GRUPO
-                                For Each itens In pdv.itens
+                        If Not IsNothing(item.itens) Then
+                            If item.itens.Count > 0 Then ' MOSTRAR ITENS DO PRODUTO GRUPO
+                                For Each subItem In item.itens
                                     ' Each sub-item's product is reloaded by codigo, replacing any
                                     ' produto it carried, so a grouped item costs one lookup per
                                     ' sub-item on every print.
-                                    itens.produto = New modelBrilatra.produto
-                                    itens.produto.selecionarProdID(estabBrilatra.id_estabelecimento, itens.codigo, False, 0)
-                                    imp.imprimirLinha(imp.Tabulacao("  >" & StrConv(itens.produto.NOME, VbStrConv.ProperCase), 25, 0, 0, 0, 0) &
-                                 imp.Tabulacao(itens.qtd, 8, 185, 0, 0, 0), 8, False, False, False, False, False, False)
+                                    subItem.produto = New modelBrilatra.produto
+                                    subItem.produto.selecionarProdID(estabBrilatra.id_estabelecimento, subItem.codigo, False, 0)
+                                    imp.imprimirLinha(imp.Tabulacao("  >" & StrConv(subItem.produto.NOME, VbStrConv.ProperCase), 25, 0, 0, 0, 0) &
+                                 imp.Tabulacao(subItem.qtd, 8, 185, 0, 0, 0), 8, False, False, False, False, False, False)
 
-                                    If itens.strAdicionais.Trim.Length > 0 Then
+                                    If subItem.strAdicionais.Trim.Length > 0 Then
 
                                         imp.imprimirLinha(" Adicionais: ", 7, False, False, False, False, False, False)
-                                        Dim itadd() As String = itens.strAdicionais.Split("/")
+                                        Dim itadd() As String = subItem.strAdicionais.Split("/")
                                         For Each sadd As String In itadd
                                             imp.imprimirLinha(sadd, 7, False, False, False, False, False, False)
                                         Next
@@ -377,9 +376,9 @@ Public Class frmPrincipal
 
                                     ' Same marker stripping as for the parent item, applied to
                                     ' each grouped sub-item.
-                                    itens.obs = itens.obs.ToUpper.Replace("VEM BUSCAR\", "").Replace("\VEM BUSCAR", "").Replace("VEM BUSCAR", "")
-                                    If itens.obs.Trim.Length > 0 Then
-                                        imp.imprimirLinha("     Obs: " & itens.obs, 7, False, False, False, False, False, False)
+                                    subItem.obs = subItem.obs.ToUpper.Replace("VEM BUSCAR\", "").Replace("\VEM BUSCAR", "").Replace("VEM BUSCAR", "")
+                                    If subItem.obs.Trim.Length > 0 Then
+                                        imp.imprimirLinha("     Obs: " & subItem.obs, 7, False, False, False, False, False, False)
                                     End If
                                 Next
                             End If
@@ -562,8 +561,7 @@ Public Class frmPrincipal
                 ' Autostart is registered only while INICIARAUTO is blank. The INICIARAUTO=1
                 ' appended below makes later starts skip this.
                 If iniciarAuto.Trim.Length = 0 Then
-                    Dim nomeAplicacao As String = ""
-                    nomeAplicacao = System.Diagnostics.Process.GetCurrentProcess.
+                    Dim nomeAplicacao As String = System.Diagnostics.Process.GetCurrentProcess.
                          ProcessName.
                          Replace(".vshost", "").Replace(".exe", "")
 
@@ -695,8 +693,7 @@ Public Class frmPrincipal
                     End If
 
                     If iniciarAuto.Trim.Length = 0 Then
-                        Dim nomeAplicacao As String = ""
-                        nomeAplicacao = System.Diagnostics.Process.GetCurrentProcess.
+                        Dim nomeAplicacao As String = System.Diagnostics.Process.GetCurrentProcess.
                      ProcessName.
                      Replace(".vshost", "").Replace(".exe", "")
 
@@ -728,8 +725,7 @@ Public Class frmPrincipal
                         ' below and start again once every check has passed.
                         Me.TimerMovimento.Enabled = False
                         Me.TimerImportarPedido.Enabled = False
-                        Dim macGerenciador As String = ""
-                        macGerenciador = RetornaMAC()
+                        Dim macGerenciador As String = RetornaMAC()
                         '' Selecionar Mac Gerenciador
                         If estabBrilatra.SelecionaMacGerenciador(id_estabelecimento) = True Then
 
@@ -1080,15 +1076,15 @@ Public Class frmPrincipal
                                 Exit Sub
                             End If
                         Else
-                            Dim tipointphar As modelBrilatra.pedido.filtrPesquisa
+                            Dim tipoFiltro As modelBrilatra.pedido.filtrPesquisa
                             If rdCliente.Checked Then
-                                tipointphar = modelBrilatra.pedido.filtrPesquisa.CLIENTE
+                                tipoFiltro = modelBrilatra.pedido.filtrPesquisa.CLIENTE
                             ElseIf rdEndereco.Checked Then
-                                tipointphar = modelBrilatra.pedido.filtrPesquisa.ENDEREÇO
+                                tipoFiltro = modelBrilatra.pedido.filtrPesquisa.ENDEREÇO
                             Else
-                                tipointphar = modelBrilatra.pedido.filtrPesquisa.TELEFONE
+                                tipoFiltro = modelBrilatra.pedido.filtrPesquisa.TELEFONE
                             End If
-                            listpedido = pedido.selecionarPedidos(CDate(txtDataInicial.Text & " 00:00"), CDate(txtDataFinal.Text & " 23:59"), estabBrilatra.id_estabelecimento, txtPesquisa.Text, tipointphar)
+                            listpedido = pedido.selecionarPedidos(CDate(txtDataInicial.Text & " 00:00"), CDate(txtDataFinal.Text & " 23:59"), estabBrilatra.id_estabelecimento, txtPesquisa.Text, tipoFiltro)
                         End If
 
                     Else
@@ -1111,13 +1107,13 @@ Public Class frmPrincipal
                     Dim nPedidos As Integer = 0
 
                     If listpedido.Count > 0 Then
-                        For Each pdv In listpedido
-                            faturamento += pdv.total
+                        For Each encontrado In listpedido
+                            faturamento += encontrado.total
                             nPedidos += 1
-                            Dim componente As New ControlPedido(pdv)
+                            Dim componente As New ControlPedido(encontrado)
                             FlpanelPedidos.Controls.Add(componente)
                             ' The last order in the list is scrolled into view and opened.
-                            If listpedido.IndexOf(pdv) = listpedido.Count - 1 Then
+                            If listpedido.IndexOf(encontrado) = listpedido.Count - 1 Then
                                 FlpanelPedidos.ScrollControlIntoView(componente)
                                 componente.Pedido_click()
                             End If
@@ -1151,7 +1147,7 @@ Public Class frmPrincipal
 
     End Sub
     Private Sub txtPesquisa_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtPesquisa.KeyPress
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = ControlChars.Cr Then
             pesquisaPedidos()
 
         End If
@@ -1230,7 +1226,7 @@ Public Class frmPrincipal
         End Try
     End Function
     ''' <summary>
-    ''' With resize True, every child is resized: 630x690 in the normal window state (0), otherwise
+    ''' With resize True, every child is resized: 630x690 in the normal window state, otherwise
     ''' the panel size less 3 px, so 638x695 gives 635x692. Returns True after activating the first
     ''' child whose Name matches. The loop stops at that match, so callers that only resize pass "".
     ''' </summary>
@@ -1241,7 +1237,7 @@ Public Class frmPrincipal
         For Each f As Form In Me.MdiChildren.ToList
 
             If resize Then
-                If WindowState = 0 Then
+                If WindowState = FormWindowState.Normal Then
                     f.Size = New Size(630, 690)
                 Else
                     f.Size = New Size(PnlDadosPedidos.Size.Width - 3,

@@ -1,6 +1,6 @@
 ''' <summary>
-''' Issue 8, through the program's own code: rejecting an order with a reason chosen in frmRejeicao
-''' (job 4), the call-center tick (job 14) and the customer's e-mail notice (job 3).
+''' Through the program's own code: rejecting an order with a reason chosen in frmRejeicao, the
+''' call-center tick and the customer's e-mail notice.
 ''' </summary>
 Public Class ProgramTests
     Private Const PRODUTO = 8801
@@ -89,7 +89,7 @@ Public Class ProgramTests
         End Using
     End Sub
 
-    ''' <summary>Answers SMTP on 127.0.0.1:587 (the port enviarEmailNotificaoCliente uses) and keeps each session's lines.</summary>
+    ''' <summary>Answers SMTP on 127.0.0.1:587 (the port enviarEmailNotificacaoCliente uses) and keeps each session's lines.</summary>
     Private Class ServidorSmtp
         Private ReadOnly escuta As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 587)
         Public ReadOnly sessoes As New List(Of String)
