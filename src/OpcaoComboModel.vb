@@ -26,7 +26,6 @@ Public Class OpcaoComboModel
         cmdconSQL.Connection = New SqlClient.SqlConnection(dados.GetConSQL.Trim())
         Dim reg As SqlClient.SqlDataReader
         Dim opcaoCombo As New OpcaoComboModel
-        Dim Observacao As New depto
 
         cmdconSQL.CommandText = "select * from opcaoCombo where idOpcaoCombo=@idOpcaoCombo "
         cmdconSQL.Parameters.Add("@idOpcaoCombo", SqlDbType.Int).Value = idOpcaoCombo
@@ -82,7 +81,7 @@ Public Class OpcaoComboModel
         cmdconSQL.Connection = New SqlClient.SqlConnection(dados.GetConSQL.Trim())
         Dim reg As SqlClient.SqlDataReader
         Dim opcoesCombo As New List(Of OpcaoComboModel)
-        Dim Observacao As New depto
+        Dim depto As New depto
 
         cmdconSQL.CommandText = "select * from opcaoCombo where codCombo=@codCombo order by sequencia "
         cmdconSQL.Parameters.Add("@codCombo", SqlDbType.Int).Value = codCombo
@@ -98,9 +97,10 @@ Public Class OpcaoComboModel
                     opcaoCombo.codProd = mCint(reg("codproduto"))
                     opcaoCombo.codDepto = mCstr(reg("codDepto"))
                     If opcaoCombo.codDepto <> "" Then
-                        ' nomeDepto stays empty when the department cannot be found.
-                        If Observacao.selecionar(opcaoCombo.codDepto) Then
-                            opcaoCombo.nomeDepto = Observacao.nome
+                        ' One depto serves every option, so a code that is not found keeps the name loaded
+                        ' before, or stays empty when none was.
+                        If depto.selecionar(opcaoCombo.codDepto) Then
+                            opcaoCombo.nomeDepto = depto.nome
                         End If
                     End If
                     opcaoCombo.descricao = mCstr(reg("descricao"))
@@ -147,7 +147,6 @@ Public Class OpcaoComboModel
         cmdconSQL.Connection = New SqlClient.SqlConnection(dados.GetConSQL.Trim())
         Dim reg As SqlClient.SqlDataReader
         Dim produtos As New List(Of produto)
-        Dim obs As New observacao
 
         cmdconSQL.Parameters.Add("@idOpcaoCombo", SqlDbType.Int).Value = idOpcaoCombo
         cmdconSQL.CommandText = "select a.codigo from produto a inner join opcaoComboProduto b on(a.CODIGO=b.codProduto) where b.idOpcaoCombo = @idOpcaoCombo "

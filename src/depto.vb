@@ -52,7 +52,6 @@ Public Class depto
             ' Codes are right-aligned to three characters: "5" becomes "  5", and "1234" keeps
             ' only "234". codDepto must not be Nothing, because Trim is called on it.
             cmd.Parameters.Add("@codigo", SqlDbType.VarChar).Value = Right(Space(3) & codDepto.Trim, 3)
-            Dim depto As New depto
             dr = cmd.ExecuteReader
             If dr.HasRows Then
                 dr.Read()

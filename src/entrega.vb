@@ -643,7 +643,7 @@ Public Class entrega
                 End If
             End If
             ' An aplicacao value other than "P" is stored unchanged.
-            Me.empresa = CType(IIf(pedidoPdk.aplicacao.Equals("P"), "W", pedidoPdk.aplicacao), String) '-> codigo empresa, w=taltatix
+            Me.empresa = IIf(pedidoPdk.aplicacao.Equals("P"), "W", pedidoPdk.aplicacao) '-> codigo empresa, w=taltatix
             Me.hora = FormatDateTime(Now, vbShortTime)
             '-------------------------------------------------
             Me.baixa = "N"
@@ -753,7 +753,7 @@ Public Class entrega
                     End If
                 End If
 
-                entrega.empresa = CType(IIf(pedidoPDK.aplicacao.Equals("P"), "W", pedidoPDK.aplicacao), String) '-> codigo empresa, w=taltatix
+                entrega.empresa = IIf(pedidoPDK.aplicacao.Equals("P"), "W", pedidoPDK.aplicacao) '-> codigo empresa, w=taltatix
                 entrega.hora = FormatDateTime(Now, vbShortTime)
                 entrega.baixa = "N"
                 entrega.impresso = estabBrilatra.maquino_moventra
@@ -875,8 +875,8 @@ Public Class entrega
                                         item_.numero = Me.numero
                                         ' A child points to its parent's moventra identity. The
                                         ' parent must therefore be inserted first, and its
-                                        ' idmoventa is only known after inserirItem returns.
-                                        item_.idCombo = item_entrega.idmoventa
+                                        ' idmoventra is only known after inserirItem returns.
+                                        item_.idCombo = item_entrega.idmoventra
 
                                         If Not inserirItem(item_, cmd) Then
                                             cmd.Transaction.Rollback()
@@ -1007,7 +1007,7 @@ Public Class entrega
     End Function
 
     ''' <summary>
-    ''' This inserts one moventra row and reads its identity into idmoventa. It then inserts the
+    ''' This inserts one moventra row and reads its identity into idmoventra. It then inserts the
     ''' row's add-ons on the same command and connection. A missing identity returns False without
     ''' inserting add-ons.
     ''' </summary>
@@ -1061,9 +1061,9 @@ Public Class entrega
             End With
 
             ' Combo children and add-on rows both take their key from this identity.
-            item.idmoventa = mCint(cmd.ExecuteScalar())
+            item.idmoventra = mCint(cmd.ExecuteScalar())
 
-            If item.idmoventa > 0 Then
+            If item.idmoventra > 0 Then
 
                 ' The result is not checked. A failure here surfaces only as an exception.
                 inserirObsLancada(item, cmd)
@@ -1102,7 +1102,7 @@ Public Class entrega
                     cmd.CommandText = "insert into obslancada (idmoventra, codobs, descricao, quantidade, valor, situacao, codProduto, dosagemVinculadaObs) values (@idmoventra, @codobs, @descricao, @quantidade, @valor, @situacao, @codProduto, @dosagemVinculadaObs) "
 
                     With cmd.Parameters
-                        .Add("@idmoventra", SqlDbType.Int).Value = item.idmoventa
+                        .Add("@idmoventra", SqlDbType.Int).Value = item.idmoventra
                         .Add("@codobs", SqlDbType.Int).Value = obs.codobs
                         .Add("@descricao", SqlDbType.VarChar).Value = obs.descricao
                         .Add("@quantidade", SqlDbType.Decimal).Value = obs.quantidade

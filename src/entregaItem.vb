@@ -1,7 +1,7 @@
 Imports System.Data.SqlClient
 
 Public Class entregaItem
-    Public Property idmoventa As Integer
+    Public Property idmoventra As Integer
     Public Property empresa As String = ""
     Public Property datac As Date
     Public Property cliente As Integer
@@ -27,8 +27,7 @@ Public Class entregaItem
     ''' </summary>
     Public ReadOnly Property obs_Adicionais As String
         Get
-            Dim ret As String = ""
-            ret = obs
+            Dim ret As String = obs
             If Not IsNothing(adicionais) Then
                 For Each adc In adicionais
 

@@ -2,7 +2,7 @@ Imports System.IO
 
 Public Class funcoes
     Public Shared Function DiretorioAplicativo() As String
-        Return Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location).ToString
+        Return Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location)
     End Function
 
     ''' <summary>
@@ -11,8 +11,7 @@ Public Class funcoes
     ''' </summary>
     Public Shared Function mCdate(ByVal value) As Date
         If IsDBNull(value) Then
-            value = "01/01/1900"
-            Return value
+            Return "01/01/1900"
         Else
             Return value
         End If
@@ -23,8 +22,7 @@ Public Class funcoes
     ''' </summary>
     Public Shared Function mCstr(ByVal value) As String
         If IsDBNull(value) Then
-            value = ""
-            Return value
+            Return ""
         Else
             Return value
         End If
@@ -35,8 +33,7 @@ Public Class funcoes
     ''' </summary>
     Public Shared Function mCint(ByVal value) As Integer
         If IsDBNull(value) Then
-            value = 0
-            Return value
+            Return 0
         Else
             Return value
         End If
@@ -44,8 +41,7 @@ Public Class funcoes
 
     Public Shared Function mCdec(ByVal value) As Decimal
         If IsDBNull(value) Then
-            value = 0.0
-            Return value
+            Return 0
         Else
             Return value
         End If

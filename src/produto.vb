@@ -530,13 +530,13 @@ Public Class produto
     ''' <summary>
     ''' Trimmed on set; as with cstTributacao, assigning Nothing throws.
     ''' </summary>
-    Private _cstrTributacaoPis As String
+    Private _cstTributacaoPis As String
     Public Property cstTributacaoPis() As String
         Get
-            Return _cstrTributacaoPis
+            Return _cstTributacaoPis
         End Get
         Set(value As String)
-            _cstrTributacaoPis = value.Trim()
+            _cstTributacaoPis = value.Trim()
         End Set
     End Property
 
@@ -869,16 +869,15 @@ Public Class produto
     ''' </summary>
     Public Function selecionar(cod As Integer) As Boolean
         Dim sql As String = ""
-        Dim cmd As New SqlCommand
         Dim dr As SqlDataReader
         Dim Conn As New SqlClient.SqlConnection(dados.GetConSQL.Trim)
         Try
             Conn.Open()
             ' upper() makes the finalidade match independent of how the column text is cased.
             sql = "Select * from produto where codigo =@codigo and (CHARINDEX('VENDA', upper(finalidade)) > 0 OR CHARINDEX('BRILATRA', upper(finalidade)) > 0) "
-            Dim cmd1 As New SqlCommand(sql, Conn)
-            cmd1.Parameters.Add("@codigo", SqlDbType.Int).Value = cod
-            dr = cmd1.ExecuteReader()
+            Dim cmd As New SqlCommand(sql, Conn)
+            cmd.Parameters.Add("@codigo", SqlDbType.Int).Value = cod
+            dr = cmd.ExecuteReader()
             If dr.HasRows Then
                 ' Only the first row is read, so codigo is taken to identify a single product.
                 dr.Read()
