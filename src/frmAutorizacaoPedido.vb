@@ -167,14 +167,13 @@ Public Class frmAutorizacaoPedido
         Try
             ' The bell is stopped before the confirmation, so answering No leaves it silent.
             My.Computer.Audio.Stop()
-            Dim msg As MsgBoxResult = MsgBox("Tem certeza que deseja rejeitar este pedido", vbYesNo)
-            If msg = MsgBoxResult.Yes Then
-                Using frmMotivo As New frmRejeicao
-                    frmMotivo.ShowDialog(Me)
+            If MsgBox("Tem certeza que deseja rejeitar este pedido", vbYesNo) = MsgBoxResult.Yes Then
+                Using rejeicao As New frmRejeicao
+                    rejeicao.ShowDialog(Me)
                     ' A blank or cancelled reason leaves autorizacaoLoja empty, so the order stays
                     ' pending and the form cannot close.
-                    If frmMotivo.strMotivo.Trim.Length > 0 Then
-                        _pedido.msgAutorizacao_rejeicao = frmMotivo.strMotivo.Trim
+                    If rejeicao.strMotivo.Trim.Length > 0 Then
+                        _pedido.msgAutorizacao_rejeicao = rejeicao.strMotivo.Trim
                         _pedido.autorizacaoLoja = "N"
                         If _pedido.atualizarPedido() Then
                             Me.Close()
@@ -196,9 +195,9 @@ Public Class frmAutorizacaoPedido
     End Sub
 
     Private Sub frmAutorizacaoPedido_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
-        If IO.File.Exists(DiretorioAplicativo() & "\" & "sino.wav") = True Then
+        If IO.File.Exists(DiretorioAplicativo() & "\sino.wav") = True Then
             ' BackgroundLoop keeps ringing until Audio.Stop is called.
-            My.Computer.Audio.Play(DiretorioAplicativo() & "\" & "sino.wav", Microsoft.VisualBasic.AudioPlayMode.BackgroundLoop)
+            My.Computer.Audio.Play(DiretorioAplicativo() & "\sino.wav", Microsoft.VisualBasic.AudioPlayMode.BackgroundLoop)
         Else
             MsgBox("Arquivo sino.wav não encontrado, entre em contao com o fornecedor.", MsgBoxStyle.Critical)
         End If

@@ -109,22 +109,20 @@ Public Class frmConfiguracao
                     sw.Close()
                 End Try
 
-                Dim key As String = ""
                 ' The name is taken without ".vshost" and ".exe", so running under the Visual
                 ' Studio host uses the same value name. For example, "Gerenciador.vshost" becomes
                 ' "Gerenciador".
-                key = Process.GetCurrentProcess().ProcessName.Replace(".vshost", "").Replace(".exe", "")
-                Dim objs As Microsoft.Win32.RegistryKey
-                objs = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run\", True)
+                Dim key As String = Process.GetCurrentProcess().ProcessName.Replace(".vshost", "").Replace(".exe", "")
+                Dim reg As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run\", True)
                 ' The old value is always removed first and written again only when checked.
                 ' Unchecking removes autostart, and checking points it at the current executable
                 ' path.
-                If Not IsNothing(objs.GetValue(key)) Then
-                    objs.DeleteValue(key)
+                If Not IsNothing(reg.GetValue(key)) Then
+                    reg.DeleteValue(key)
                 End If
 
                 If ckIniciarAuto.Checked Then
-                    objs.SetValue(key, System.Reflection.Assembly.GetExecutingAssembly.Location)
+                    reg.SetValue(key, System.Reflection.Assembly.GetExecutingAssembly.Location)
                 End If
 
                 ' After this message, End stops the process immediately. New settings take effect

@@ -389,7 +389,7 @@ Public Class frmImportSincTaltatix
     ''' CodGrupo 0. Observations inside a group are sent without them.
     ''' </summary>
     Function importSincObservacoes() As Boolean
-        Dim lisObs As New List(Of modelBrilatra.observac)
+        Dim listObs As New List(Of modelBrilatra.observac)
         Dim obs As New modelBrilatra.observac
 
         Try
@@ -428,28 +428,28 @@ Public Class frmImportSincTaltatix
                                     Next
                                 End If
 
-                                Dim listProduto = New List(Of modelBrilatra.produto)
+                                Dim listProduto As List(Of modelBrilatra.produto)
                                 listProduto = observacWin.getObsProduto()
 
                                 .ListaProd = New List(Of modelBrilatra.produto)
-                                For Each obss In listProduto
+                                For Each prodObs In listProduto
                                     Dim prod As New modelBrilatra.produto
 
                                     prod.ID_ESTABELECIMENTO = estabBrilatra.id_estabelecimento
                                     ' Only the product code is sent for each linked product.
-                                    prod.CODIGO = obss.CODIGO
+                                    prod.CODIGO = prodObs.CODIGO
 
                                     .ListaProd.Add(prod)
                                 Next
                             End If
                         End With
 
-                        lisObs.Add(observacPdk)
+                        listObs.Add(observacPdk)
                     End If
                 End If
             Next
 
-            Return obs.importSincObs(estabBrilatra.id_estabelecimento, lisObs)
+            Return obs.importSincObs(estabBrilatra.id_estabelecimento, listObs)
         Catch ex As Exception
             Throw New Exception("Erro ao executar importSincObservacoes. Detalhes:  " & ex.Message)
         End Try
@@ -507,8 +507,8 @@ Public Class frmImportSincTaltatix
     Private Sub carregarCombos()
         Try
             Dim cb As New ComboModel
-            Dim listproduto As List(Of ComboModel)
-            listproduto = cb.selecionar()
+            Dim listCombos As List(Of ComboModel)
+            listCombos = cb.selecionar()
 
             dgvCombos.AutoGenerateColumns = False
 
@@ -526,7 +526,7 @@ Public Class frmImportSincTaltatix
             dt.Columns.Add(dc)
 
             Dim dr As DataRow
-            For Each w In listproduto
+            For Each w In listCombos
                 dr = dt.NewRow()
                 dr("produto.codigo") = w.produto.codigo
                 dr("produto.nome") = w.produto.nome
@@ -548,7 +548,7 @@ Public Class frmImportSincTaltatix
     Private Sub selecionaCombosBrilatra()
         Try
             Dim prodPdk As New modelBrilatra.produto
-            Dim listProd As New List(Of modelBrilatra.produto)
+            Dim listProd As List(Of modelBrilatra.produto)
 
             listProd = prodPdk.selecionarTodos(estabBrilatra.id_estabelecimento, True, True)
 
@@ -587,7 +587,7 @@ Public Class frmImportSincTaltatix
     Private Sub selecionadeptosBrilatra()
         Try
             Dim deptoPdk As New modelBrilatra.depto
-            Dim listDeptoPdk As New List(Of modelBrilatra.depto)
+            Dim listDeptoPdk As List(Of modelBrilatra.depto)
 
             ' Only departments returned for the "ATIVO" filter pre-check rows.
             listDeptoPdk = deptoPdk.selecionar(estabBrilatra.id_estabelecimento, "", "", "ATIVO", "")
@@ -785,7 +785,7 @@ Public Class frmImportSincTaltatix
     Private Sub carregarObs()
         Try
             Dim obs As New observacao
-            Dim lista As New List(Of observacao)
+            Dim lista As List(Of observacao)
 
             lista = obs.selecionar()
             dgvObservac.AutoGenerateColumns = False
@@ -801,7 +801,7 @@ Public Class frmImportSincTaltatix
     Private Sub carregaObsBrilatra()
         Try
             Dim obsPdk As New modelBrilatra.observac
-            Dim listObsPdk As New List(Of modelBrilatra.observac)
+            Dim listObsPdk As List(Of modelBrilatra.observac)
 
             listObsPdk = obsPdk.selecionar(estabBrilatra.id_estabelecimento, 0, 0, "", "")
 
