@@ -1,5 +1,5 @@
--- The platform's database (MariaDB), with the columns modelBrilatra's classes use. Part 1: stores,
--- users, printers, opening hours, rejection reasons and table reservations.
+-- The platform's database (MariaDB), with the columns modelBrilatra's classes use: stores, users,
+-- printers, opening hours, rejection reasons and table reservations.
 CREATE TABLE IF NOT EXISTS estabelecimento (
   id_estabelecimento INT AUTO_INCREMENT PRIMARY KEY,
   nome VARCHAR(100) NOT NULL DEFAULT '',
@@ -83,7 +83,7 @@ CREATE TABLE IF NOT EXISTS reservamesa (
   FOREIGN KEY (id_estabelecimento) REFERENCES estabelecimento (id_estabelecimento) ON DELETE CASCADE
 );
 
--- Platform orders (modelBrilatra part 2): customers, their link to each store's point-of-sale
+-- Platform orders: customers, their link to each store's point-of-sale
 -- customer, payment forms, orders, items with their combo sub-items, and the items' add-ons.
 -- id_estabelecimento and codigo refer to the store and the product by value, without foreign keys.
 
@@ -188,7 +188,7 @@ CREATE TABLE IF NOT EXISTS pedidoitemadicional (
   KEY ix_adicional_item (idPedidoItem)
 );
 
--- The catalog a store exports (modelBrilatra part 3): departments, products and combos, combo
+-- The catalog a store exports: departments, products and combos, combo
 -- options with their products, and notes with their department and product links.
 -- Rows are keyed by the store and the point-of-sale's code, without foreign keys.
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Job 10, the catalog a store exports: frmImportSincTaltatix with its grids filled from the
+''' The catalog a store exports: frmImportSincTaltatix with its grids filled from the
 ''' point-of-sale (taltatix, behind the SQL Server stand-in) and rows checked as a user would, its
 ''' sync functions sending them to the platform's tables (brilatra). Each test uses its own store
 ''' and point-of-sale codes.

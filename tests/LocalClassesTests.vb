@@ -20,7 +20,7 @@ Public Class LocalClassesTests
         Next
     End Sub
 
-    ''' <summary>A department with code "  9nn", replacing any row left with that code.</summary>
+    ''' <summary>A department with code 950 + n, replacing any row left with that code.</summary>
     Private Function depto(n As Integer, nome As String, finalidade As String, situacao As String) As String
         Dim cod = CStr(950 + n)
         Sql("taltatix", "delete from depto where codigo = @p0; insert into depto (codigo, nome, finalidade, situacao, completa1und, deptosVinculados) values (@p0, @p1, @p2, @p3, 'N', '  1')", cod, nome, finalidade, situacao)
@@ -71,7 +71,7 @@ Public Class LocalClassesTests
         Assert.Equal({CInt(a), CInt(b)}, lista)
 
         Dim d1 As New GerenciadorBrilatra.depto
-        Assert.True(d1.selecionar(CInt(b).ToString))
+        Assert.True(d1.selecionar(b))
         Assert.Equal("TDS B", d1.nome)
         Assert.Equal("  1", d1.DeptosVinculados)
     End Sub

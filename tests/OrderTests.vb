@@ -1,5 +1,5 @@
 ''' <summary>
-''' Orders (issue 6, jobs 3 to 8): platform orders imported into the point-of-sale database,
+''' Orders: platform orders imported into the point-of-sale database,
 ''' printed, searched, moved through their stages, accepted and rejected, each through the
 ''' program's own code.
 ''' </summary>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Job 1: the store-mode start, Form1_Load as the program runs it, from configGerenciador.txt and
+''' The store-mode start, Form1_Load as the program runs it, from configGerenciador.txt and
 ''' TALTATIX.UDL beside the exe.
 ''' </summary>
 Public Class StartTests

@@ -1,6 +1,7 @@
 ''' <summary>
-''' Jobs 2, 9, 11, 12 and 13 through the forms' and frmPrincipal's own code, against the platform's
-''' database (modelBrilatra). Each test seeds a store of its own and sets moduloGerenciador to it.
+''' The store's login, settings, opening hours, status, reasons, reservations and tray, through the
+''' forms' and frmPrincipal's own code, against the platform's database (modelBrilatra). Each test
+''' seeds a store of its own and sets moduloGerenciador to it.
 ''' </summary>
 Public Class StoreTests
     ''' <summary>
