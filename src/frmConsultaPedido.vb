@@ -12,7 +12,7 @@ Public Class frmConsultaPedido
         _pedido = pedido
     End Sub
 
-    Private Sub frmAutorizacaoPedido_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmConsultaPedido_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             lblNroPedido.Text = _pedido.codpedido
             lblDataEntrega.Text = _pedido.data
@@ -148,7 +148,7 @@ Public Class frmConsultaPedido
         End Try
     End Sub
 
-    Private Sub frmAutorizacaoPedido_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+    Private Sub frmConsultaPedido_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         'SOM
         If IO.File.Exists(DiretorioAplicativo() & "\sino.wav") Then
             ' Background playback keeps Shown from blocking. If the file is missing, no sound

@@ -18,7 +18,7 @@ Public Class frmLogin
     ''' Enter submits only while the button is enabled, so pressing it while a login is running does
     ''' not start a second one.
     ''' </summary>
-    Private Sub SenhaTB_KeyPress(sender As Object, e As KeyEventArgs) Handles SenhaTB.KeyDown
+    Private Sub SenhaTB_KeyDown(sender As Object, e As KeyEventArgs) Handles SenhaTB.KeyDown
         If e.KeyCode = Keys.Enter Then
             If ConfirmarUsuarioBT.Enabled = True Then
                 Call Login()
